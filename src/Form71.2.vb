@@ -1,0 +1,73 @@
+Imports System.Drawing.Text
+Imports System.Drawing.Drawing2D
+Partial Public Class Form71
+    Inherits System.Windows.Forms.Form
+
+#Region "関数定義"
+    ''' <summary>
+    ''' Counts bytes as Shift_JIS, so full-width Japanese characters count 2 and ASCII counts 1; for
+    ''' example, "aあ" gives 3.
+    ''' </summary>
+    Public Shared Function LenB(ByVal stTarget As String) As Integer
+        Return System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(stTarget)
+    End Function
+    ''' <summary>
+    ''' Cuts by characters, not by LenB bytes. If iLength exceeds the length, the whole string is
+    ''' returned; a negative iLength makes Substring throw.
+    ''' </summary>
+    Public Shared Function SRight(ByVal stTarget As String,
+ByVal iLength As Integer) As String
+        If iLength <= stTarget.Length Then
+            Return stTarget.Substring(stTarget.Length - iLength)
+        Else
+            Return stTarget
+        End If
+
+    End Function
+
+   ''' <summary>
+   ''' Same rules as SRight, taken from the start of the string.
+   ''' </summary>
+   Public Shared Function SLeft(stTarget As String,
+   iLength As Integer) As String
+
+        If iLength <= stTarget.Length Then
+            Return stTarget.Substring(0, iLength)
+        Else
+            Return stTarget
+        End If
+
+    End Function
+#End Region
+
+    ''' <summary>
+    ''' g3 and fntc must be set before calling. The white bitmap covers whatever lies beneath it.
+    ''' The 60-pixel-high brace is stretched to bai, so bai=120 doubles its height.
+    ''' </summary>
+    Public Sub Kakko(xx As Integer, yy As Integer, bai As Integer)
+
+        Dim bm As New Bitmap(30, 60)
+        Dim g4 As Drawing.Graphics = Drawing.Graphics.FromImage(bm)
+        g4.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g4.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g3.DrawImage(bm, xx - 10, yy - 13, 30, bai)
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Same as Kakko, but it draws onto g instead of g3.
+    ''' </summary>
+    Public Sub Gkakko(xx As Integer, yy As Integer, bai As Integer)
+
+        Dim bm As New Bitmap(30, 60)
+        Dim g4 As Drawing.Graphics = Drawing.Graphics.FromImage(bm)
+        g4.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g4.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g.DrawImage(bm, xx - 10, yy - 13, 30, bai)
+
+
+    End Sub
+
+
+End Class
