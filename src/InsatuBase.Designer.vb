@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Form94
+Partial Class InsatuBase
     Inherits System.Windows.Forms.Form
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
@@ -45,7 +45,7 @@ Partial Class Form94
         Me.PictureBox1.TabIndex = 82
         Me.PictureBox1.TabStop = False
         '
-        'Form94
+        'InsatuBase
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -53,8 +53,8 @@ Partial Class Form94
         Me.ClientSize = New System.Drawing.Size(1352, 450)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.PictureBox1)
-        Me.Name = "Form94"
-        Me.Text = "Form94"
+        Me.Name = "InsatuBase"
+        Me.Text = "印刷"
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
