@@ -20,17 +20,10 @@ Public Class Form61Tests
     Public Sub MenuOpensForm61AndEverySetButtonMakesTenProblems()
         Dim f = Hiraku()
         Assert.True(f.Visible)
-        For Each b In {f.Button1, f.Button2, f.Button3, f.Button4, f.Button5, f.Button6, f.Button7, f.Button8, f.Button9, f.Button11}
-            Array.Clear(f.monst, 0, 21)
-            b.PerformClick()
-            Assert.Equal("次の方程式を解きなさい。", f.monst(0))
-            Assert.Equal(3, f.miti(1))
-            For i = 1 To 10
-                Assert.False(String.IsNullOrEmpty(f.monst(i)), b.Text)
-                Assert.False(String.IsNullOrEmpty(f.mkota(i)), b.Text)
-            Next
-            Assert.True(Sumi(f.PictureBox1.Image, New Rectangle(470, 55, 130, 550)) > 0, b.Text)
-        Next
+        SetWoTsukuru(f, f.PictureBox1, "次の方程式を解きなさい。", f.Button1, f.Button2, f.Button3, f.Button4, f.Button5, f.Button6, f.Button7, f.Button8, f.Button9, f.Button11)
+        Assert.Equal(3, f.miti(1))
+        MondaiNomi(f.PictureBox1, f.Button2, f.RadioButton6, f.RadioButton5, f.Button12)
+        Kopi(f.PictureBox1)
     End Sub
 
     <Fact>
@@ -47,37 +40,13 @@ Public Class Form61Tests
         Next
     End Sub
 
-    <Fact>
-    Public Sub ProblemsOnlyHidesAnswersUntil答表示()
-        Dim f = Hiraku()
-        f.RadioButton6.Checked = True
-        f.Button2.PerformClick()
-        Assert.True(f.Button12.Visible)
-        Assert.Equal(0, Sumi(f.PictureBox1.Image, New Rectangle(470, 55, 130, 550)))
-        f.Button12.PerformClick()
-        Assert.False(f.Button12.Visible)
-        Assert.True(f.RadioButton5.Checked)
-        Assert.True(Sumi(f.PictureBox1.Image, New Rectangle(0, 55, 600, 550)) > 0)
-    End Sub
 
-    <Fact>
-    Public Sub ClickOnThePictureCopiesItToTheClipboard()
-        Dim f = Hiraku()
-        f.Button1.PerformClick()
-        Dim texts = Kotaeru(DialogResult.Yes, Sub() Kurikku(f.PictureBox1))
-        Assert.Equal({"クリックボードにコピーしますか？", "クリックボードにコピーしました。"}, texts)
-        texts = Kotaeru(DialogResult.No, Sub() Kurikku(f.PictureBox1))
-        Assert.Equal({"クリックボードにコピーしますか？"}, texts)
-    End Sub
 
     <Fact>
     Public Sub TenProblemSheetHasEveryProblemAndItsAnswer()
         Dim f = Hiraku()
         f.Button7.PerformClick()
-        f.Button10.PerformClick()
-        Dim s = Forms.Form62
-        Assert.True(s.Visible)
-        Assert.Equal(f.monst, s.mondai.Take(21))
+        Dim s = Insatu(f, f.Button10, Function() Forms.Form62)
         For k = 1 To 10
             Assert.True(Gyou(s.PictureBox1.Image, k, 160) > 0)
             Assert.True(Gyou(s.PictureBox1.Image, k, 160, 1040 + 50) > 0)
@@ -88,15 +57,13 @@ Public Class Form61Tests
     Public Sub HalfSheetsHoldTheirProblemsWithAlignedWorking()
         Dim f = Hiraku()
         f.Button1.PerformClick()
-        f.Button20.PerformClick()
-        Dim img = Forms.Form63.PictureBox1.Image
+        Dim img = Insatu(f, f.Button20, Function() Forms.Form63).PictureBox1.Image
         For k = 1 To 6
             Assert.True(Gyou(img, k, 250) > 0)
             ' Mon1's working has three lines, indented 350 px for an equation set.
             Assert.True(Sumi(img, New Rectangle(650 * ((k - 1) Mod 2) + 300, 150 + 250 * ((k - 1) \ 2) + 1040 + 50, 300, 150)) > 0)
         Next
-        f.Button21.PerformClick()
-        img = Forms.Form64.PictureBox1.Image
+        img = Insatu(f, f.Button21, Function() Forms.Form64).PictureBox1.Image
         Assert.True(Gyou(img, 4, 250) > 0)
         Assert.Equal(0, Gyou(img, 5, 250))
     End Sub
@@ -124,18 +91,8 @@ Public Class Form61Tests
     Public Sub SelectionOutside1To10IsRefusedAndOpensNoSheet()
         Dim f = Hiraku()
         f.Button1.PerformClick()
-        Forms.Form66.Close()
-        Forms.Form67.Close()
-        f.TextBox5.Text = "11"
-        Assert.Equal({"1～10の数字を入力して下さい。"}, Kotaeru(DialogResult.OK, Sub() f.Button13.PerformClick()))
-        Assert.Equal("", f.TextBox5.Text)
-        f.TextBox3.Text = "0"
-        Assert.Equal({"1～10の数字を入力して下さい。"}, Kotaeru(DialogResult.OK, Sub() f.Button14.PerformClick()))
-        Assert.Equal("", f.TextBox3.Text)
-        Assert.False(Forms.Form66.Visible)
-        Assert.False(Forms.Form67.Visible)
-        Assert.True(Utsu(f.TextBox3, "7"c))
-        Assert.False(Utsu(f.TextBox3, "a"c))
+        Kyohi(f.TextBox5, f.Button13, Function() Forms.Form66, "11")
+        Kyohi(f.TextBox3, f.Button14, Function() Forms.Form67, "0")
     End Sub
 
     <Fact>
@@ -159,15 +116,11 @@ Public Class Form61Tests
     <Fact>
     Public Sub ExampleTileReopensForm61AndMakesItsSet()
         Dim f = Hiraku()
-        f.Button24.PerformClick()
-        Dim rei = Forms.Form65
-        Assert.Equal(10, rei.Controls.OfType(Of PictureBox)().Count())
-        Kurikku(rei.Controls("PictureBox2"))
-        Assert.NotSame(f, Forms.Form61)
-        Assert.True(Forms.Form61.Visible)
+        Dim g As _1年小テスト.Form61 = Rei(f.Button24, Function() Forms.Form65, 10, 2, Function() Forms.Form61)
+        ' Set 2 (ax = b) ends its working with the answer on the second line.
         For i = 1 To 10
-            Assert.Equal(Forms.Form61.mkota(i), Forms.Form61.stkota(i + 10))
-            Assert.True(String.IsNullOrEmpty(Forms.Form61.stkota(i + 20)))
+            Assert.Equal(g.mkota(i), g.stkota(i + 10))
+            Assert.True(String.IsNullOrEmpty(g.stkota(i + 20)))
         Next
     End Sub
 
