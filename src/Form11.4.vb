@@ -27,19 +27,19 @@ Partial Public Class Form11
         ' the extra passes just draw blanks.
         For i = 1 To st.Length
             '1行終端まで
-            If Left(st, 1) = "Þ" Then
+            If Strings.Left(st, 1) = "Þ" Then
                 ' Þ and Ý only switch the lowered denominator layout on and off; they draw nothing
                 ' and do not move the pen.
                 htuki = True
-            ElseIf Left(st, 1) = "Ý" Then
+            ElseIf Strings.Left(st, 1) = "Ý" Then
                 htuki = False
             Else
                 '半角
-                If Left(st, 1) >= "a" And Left(st, i) < "{" Then
+                If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) < "{" Then
                     ' A letter in the fntcc font takes 15 px, or 22 px for m and w, and counts as
                     ' one unit.
-                    g3.DrawString(Left(st, 1), fntcc, Brushes.Black, xx + a, yy - 6 + 2)
-                    If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+                    g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + a, yy - 6 + 2)
+                    If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                         a = a + 22
                     Else
                         a = a + 15
@@ -47,13 +47,13 @@ Partial Public Class Form11
                     b = b + 1
                 Else
                     '（１）(2)  「,」・｢””。の表示
-                    If Left(st, 1) = "$" Then
+                    If Strings.Left(st, 1) = "$" Then
                         '$の場合
                         st = st.Remove(0, 1) + "   "
                         ' Each $ must have a closing $ later in the line. Otherwise IndexOf gives
                         ' -1 and Left throws.
                         iii = st.IndexOf("$") '次の$のところ
-                        s1 = Left(st, iii)
+                        s1 = Strings.Left(st, iii)
                         s3 = ""
                         For j = 1 To s1.Length + 2
                             s3 = s3 + " "
@@ -62,25 +62,25 @@ Partial Public Class Form11
                         g.DrawString(s1, fnti, Brushes.Black, xx + a + 3, yy)
                         a = a + s1.Length * 32
                         b = b + s1.Length
-                    ElseIf Left(st, 1) = "Ò" Then
+                    ElseIf Strings.Left(st, 1) = "Ò" Then
                         ' The small 2 or 3 is raised 12 px to act as an exponent.
                         g.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy - 12)
                         a = a + 12
                         b = b + 1
-                    ElseIf Left(st, 1) = "Ó" Then
+                    ElseIf Strings.Left(st, 1) = "Ó" Then
                         g.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy - 12)
                         a = a + 12
                         b = b + 1
-                    ElseIf Left(st, 1) = "~" Then
+                    ElseIf Strings.Left(st, 1) = "~" Then
                         ' ~ and ¡ draw a small 3 and 4 on the baseline.
                         g3.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy)
                         a = a + 12
                         b = b + 1
-                    ElseIf Left(st, 1) = "¡" Then
+                    ElseIf Strings.Left(st, 1) = "¡" Then
                         g3.DrawString("4", fntt, Brushes.Black, xx + a + 3, yy)
                         a = a + 12
                         b = b + 1
-                    ElseIf Left(st, 1) = "Í" Then
+                    ElseIf Strings.Left(st, 1) = "Í" Then
                         ' The scratch bitmap is reused, so it is cleared to white before each
                         ' bracket is drawn.
                         g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
@@ -90,30 +90,30 @@ Partial Public Class Form11
 
                         a = a + 11
                         b = b + 1
-                    ElseIf Left(st, 1) = "Ì" Then
+                    ElseIf Strings.Left(st, 1) = "Ì" Then
                         g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
                         g2.DrawString(")", fnt, Brushes.Black, -4, 0)
                         g3.DrawImage(CanvasBMP, xx + a + 3, yy - 12, 50, 200)
                         a = a + 14 - 5 + 3
                         b = b + 1
-                    ElseIf Left(st, 1) = "Ú" Then
+                    ElseIf Strings.Left(st, 1) = "Ú" Then
                         g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
                         g2.DrawString("{", fnt, Brushes.Black, -7, 0)
                         g3.DrawImage(CanvasBMP, xx + a + 5, yy - 12, 50, 200)
                         a = a + 11
                         b = b + 1
-                    ElseIf Left(st, 1) = "Ù" Then
+                    ElseIf Strings.Left(st, 1) = "Ù" Then
                         g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
                         g2.DrawString("}", fnt, Brushes.Black, -4, 0)
                         g3.DrawImage(CanvasBMP, xx + a + 3, yy - 12, 50, 200)
                         a = a + 14 - 5 + 3
                         b = b + 1
-                    ElseIf Left(st, 1) = "&" Then
+                    ElseIf Strings.Left(st, 1) = "&" Then
                         'g&√47,2,3@
                         st = st.Remove(0, 1) + "   "
                         ' Root contents are written &...&, and the same pairing rule applies.
                         iii = st.IndexOf("&") '次の&のところ
-                        ss = Left(st, iii)
+                        ss = Strings.Left(st, iii)
                         s3 = ""
                         For j = 1 To ss.Length + 2
                             s3 = s3 + " "
@@ -125,21 +125,21 @@ Partial Public Class Form11
                         nn = ss.Length
                         ' iii is reused here as a counter; the closing index is no longer needed.
                         For iii = 1 To nn
-                            If Left(ss, 1) >= "a" And Left(ss, i) < "{" Then
-                                g3.DrawString(Left(ss, 1), fntcc, Brushes.Black, xx + a, yy - 6 + 2)
-                                If Left(ss, 1) = "m" Or Left(ss, 1) = "w" Then
+                            If Strings.Left(ss, 1) >= "a" And Strings.Left(ss, i) < "{" Then
+                                g3.DrawString(Strings.Left(ss, 1), fntcc, Brushes.Black, xx + a, yy - 6 + 2)
+                                If Strings.Left(ss, 1) = "m" Or Strings.Left(ss, 1) = "w" Then
                                     a = a + 22
                                 Else
                                     a = a + 15
                                 End If
                                 b = b + 1
-                            ElseIf Left(ss, 1) = "^" Then
+                            ElseIf Strings.Left(ss, 1) = "^" Then
                                 g3.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy)
                                 a = a + 12
                                 b = b + 1
                             Else
-                                g3.DrawString(Left(ss, 1), fnt, Brushes.Black, xx + a, yy)
-                                If Left(ss, 1) >= "(" And Left(ss, i) < ":" Then
+                                g3.DrawString(Strings.Left(ss, 1), fnt, Brushes.Black, xx + a, yy)
+                                If Strings.Left(ss, 1) >= "(" And Strings.Left(ss, i) < ":" Then
                                     a = a + 14
                                     b = b + 1
                                 Else
@@ -152,11 +152,11 @@ Partial Public Class Form11
                         ' The root's overbar spans from just after the √ to the end of its
                         ' contents.
                         g3.DrawLine(pen1b, xx + x2, yy + 1, xx + a, yy + 1)
-                    ElseIf Left(st, 1) = "@" Then
+                    ElseIf Strings.Left(st, 1) = "@" Then
                         '@
                         st = st.Remove(0, 1) + "   "
                         iii = st.IndexOf("@") '次の@のところ
-                        ss = Left(st, iii)
+                        ss = Strings.Left(st, iii)
                         s3 = ""
                         For j = 1 To ss.Length + 2
                             s3 = s3 + " "
@@ -165,11 +165,11 @@ Partial Public Class Form11
                         g3.DrawString(ss, fnt, Brushes.Black, xx + a + 3, yy)
                         a = a + ss.Length * 16
                         b = b + ss.Length
-                    ElseIf Left(st, 1) = "¢" Then
+                    ElseIf Strings.Left(st, 1) = "¢" Then
                         '¢
                         st = st.Remove(0, 1) + "   "
                         iii = st.IndexOf("¢") '次の¢のところ
-                        ss = Left(st, iii)
+                        ss = Strings.Left(st, iii)
                         s3 = ""
                         For j = 1 To ss.Length + 2
                             s3 = s3 + " "
@@ -185,34 +185,34 @@ Partial Public Class Form11
                         End If
                         a = a + ss.Length * 16
                         b = b + ss.Length
-                    ElseIf Left(st, 1) = "Æ" Then
+                    ElseIf Strings.Left(st, 1) = "Æ" Then
                         ' Plus-minus is a + raised 2 px with a - 8 px below it, in one 17 px cell.
                         g3.DrawString("+", fnt, Brushes.Black, xx + a + 3, yy - 2)
                         g3.DrawString("-", fnt, Brushes.Black, xx + a + 3, yy + 8)
                         a = a + 17
                         b = b + 1
-                    ElseIf Left(st, 1) = "^" Then
+                    ElseIf Strings.Left(st, 1) = "^" Then
                         g3.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy)
                         a = a + 12
                         b = b + 1
-                    ElseIf Left(st, 1) = "Ò" Then
+                    ElseIf Strings.Left(st, 1) = "Ò" Then
                         g3.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy - 12)
                         a = a + 12
                         b = b + 1
-                    ElseIf Left(st, 1) = "Ó" Then
+                    ElseIf Strings.Left(st, 1) = "Ó" Then
                         g3.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy - 12)
                         a = a + 12
                         b = b + 1
-                    ElseIf Left(st, 1) = "#" Then
+                    ElseIf Strings.Left(st, 1) = "#" Then
                         '#
                         st = st.Remove(0, 1) + "  "
                         ' A fraction is written #numerator/denominator#. A missing '/' or closing
                         ' '#' makes IndexOf return -1, and Left then throws.
                         iii = st.IndexOf("/") '次の/のところ
-                        s1 = Left(st, iii)
+                        s1 = Strings.Left(st, iii)
                         st = st.Remove(0, iii + 1) + "                                       　  "
                         iii = st.IndexOf("#") '次の#のところ
-                        s2 = Left(st, iii)
+                        s2 = Strings.Left(st, iii)
                         st = st.Remove(0, iii) + "                                    　 "
 
                         a = a + 2
@@ -372,14 +372,14 @@ Partial Public Class Form11
                             b = b + s1.ToString.Length + 1
                         End If
                     Else
-                        g3.DrawString(Left(st, 1), fnt, Brushes.Black, xx + a, yy)
+                        g3.DrawString(Strings.Left(st, 1), fnt, Brushes.Black, xx + a, yy)
                         ' A character whose LenB equals its Length takes 14 px and one unit. Any
                         ' other takes 28 px and two units, except ° at 12 px.
-                        If Left(st, 1).Length = LenB(Left(st, 1)) Then
+                        If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                             a = a + 14
                             b = b + 1
                         Else
-                            If Left(st, 1) = "°" Then
+                            If Strings.Left(st, 1) = "°" Then
                                 a = a + 12
                             Else
                                 a = a + 28

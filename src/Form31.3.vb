@@ -27,31 +27,31 @@ Partial Public Class Form31
         For x = 1 To st.Length
             ' "Þ" and "Ý" draw nothing and move a by nothing. They only switch daib, which lowers
             ' the digits of later fraction denominators.
-            If Left(st, 1) = "Þ" Then
+            If Strings.Left(st, 1) = "Þ" Then
                 daib = True
             Else
-                If Left(st, 1) = "Ý" Then
+                If Strings.Left(st, 1) = "Ý" Then
                     daib = False
                 Else
                     ' Lowercase a to z are drawn in fntcc, raised 4 px. "m" and "w" get a wider 22
                     ' px step.
-                    If Left(st, 1) >= "a" And Left(st, x) < "{" Then
-                        g3.DrawString(Left(st, 1), fntcc, Brushes.Black, xx + a, yy - 6 + 2)
+                    If Strings.Left(st, 1) >= "a" And Strings.Left(st, x) < "{" Then
+                        g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + a, yy - 6 + 2)
 
-                        If Left(st, 1) = "m" Or Left(st, 1) = "w" Then
+                        If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                             a = a + 22
                         Else
                             a = a + 15
                         End If
                         b += 1
                     Else
-                        If Left(st, 1) = "$" Then
+                        If Strings.Left(st, 1) = "$" Then
                             ' Every marked section needs its closing marker. If IndexOf returns
                             ' -1, Left is called with a negative length and throws
                             ' ArgumentException.
                             st = st.Remove(0, 1) + "   "
                             e = st.IndexOf("$")
-                            xs = Left(st, e)
+                            xs = Strings.Left(st, e)
                             s = ""
                             For y = 1 To xs.Length + 2
                                 s += " "
@@ -67,24 +67,24 @@ Partial Public Class Form31
                         Else
 
                             ' "Ò" and "Ó" draw a raised 2 or 3 on g, 12 px above the line.
-                            If Left(st, 1) = "Ò" Then
+                            If Strings.Left(st, 1) = "Ò" Then
                                 g.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy - 12)
                                 a = a + 12
                                 b += 1
                             Else
-                                If Left(st, 1) = "Ó" Then
+                                If Strings.Left(st, 1) = "Ó" Then
                                     g.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy - 12)
                                     a = a + 12
                                     b += 1
                                 Else
                                     ' "~" and "¡" draw 3 or 4 in fntt on the text line, not
                                     ' raised.
-                                    If Left(st, 1) = "~" Then
+                                    If Strings.Left(st, 1) = "~" Then
                                         g3.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy)
                                         a = a + 12
                                         b += 1
                                     Else
-                                        If Left(st, 1) = "¡" Then
+                                        If Strings.Left(st, 1) = "¡" Then
                                             g3.DrawString("4", fntt, Brushes.Black, xx + a + 3, yy)
                                             a = a + 12
                                             b += 1
@@ -95,14 +95,14 @@ Partial Public Class Form31
                                             ' covers the whole 50x200 area, hiding anything
                                             ' already drawn there. Text drawn on this line
                                             ' afterwards lands on top of it.
-                                            If Left(st, 1) = "Í" Then
+                                            If Strings.Left(st, 1) = "Í" Then
                                                 g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                                 g4.DrawString("(", fnt, Brushes.Black, -7, 0)
                                                 g3.DrawImage(bmp, xx + a + 5, yy - 12, 50, 200)
                                                 a = a + 11
                                                 b += 1
                                             Else
-                                                If Left(st, 1) = "Ì" Then
+                                                If Strings.Left(st, 1) = "Ì" Then
                                                     g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                                     g4.DrawString(")", fnt, Brushes.Black, -4, 0)
                                                     g3.DrawImage(bmp, xx + a + 3, yy - 12, 50, 200)
@@ -110,14 +110,14 @@ Partial Public Class Form31
                                                     a = a + 14 - 5 + 3
                                                     b += 1
                                                 Else
-                                                    If Left(st, 1) = "Ú" Then
+                                                    If Strings.Left(st, 1) = "Ú" Then
                                                         g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                                         g4.DrawString("{", fnt, Brushes.Black, -7, 0)
                                                         g3.DrawImage(bmp, xx + a + 5, yy - 12, 50, 200)
                                                         a = a + 11
                                                         b += 1
                                                     Else
-                                                        If Left(st, 1) = "Ù" Then
+                                                        If Strings.Left(st, 1) = "Ù" Then
                                                             g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                                             g4.DrawString("}", fnt, Brushes.Black, -4, 0)
                                                             g3.DrawImage(bmp, xx + a + 3, yy - 12, 50, 200)
@@ -127,10 +127,10 @@ Partial Public Class Form31
                                                             ' "&...&" draws a root over its contents. Those
                                                             ' contents are laid out one character at a time,
                                                             ' unlike the other marked sections.
-                                                            If Left(st, 1) = "&" Then
+                                                            If Strings.Left(st, 1) = "&" Then
                                                                 st = st.Remove(0, 1) + "   "
                                                                 e = st.IndexOf("&")
-                                                                xs = Left(st, e)
+                                                                xs = Strings.Left(st, e)
                                                                 s = ""
                                                                 For y = 1 To xs.Length + 2
                                                                     s += " "
@@ -142,26 +142,26 @@ Partial Public Class Form31
                                                                 ' √ glyph.
                                                                 o = a
                                                                 For y = 1 To xs.Length
-                                                                    If Left(xs, 1) >= "a" And Left(xs, x) < "{" Then
-                                                                        g3.DrawString(Left(xs, 1), fntcc, Brushes.Black, xx + a, yy - 6 + 2)
+                                                                    If Strings.Left(xs, 1) >= "a" And Strings.Left(xs, x) < "{" Then
+                                                                        g3.DrawString(Strings.Left(xs, 1), fntcc, Brushes.Black, xx + a, yy - 6 + 2)
 
-                                                                        If Left(xs, 1) = "m" Or Left(xs, 1) = "w" Then
+                                                                        If Strings.Left(xs, 1) = "m" Or Strings.Left(xs, 1) = "w" Then
                                                                             a = a + 22
                                                                         Else
                                                                             a = a + 15
                                                                         End If
                                                                         b += 1
                                                                     Else
-                                                                        If Left(xs, 1) = "^" Then
+                                                                        If Strings.Left(xs, 1) = "^" Then
                                                                             g3.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy)
                                                                             a = a + 12
                                                                             b += 1
                                                                         Else
-                                                                            g3.DrawString(Left(xs, 1), fnt, Brushes.Black, xx + a, yy)
+                                                                            g3.DrawString(Strings.Left(xs, 1), fnt, Brushes.Black, xx + a, yy)
                                                                             ' Characters from "(" to "9" (brackets, operators
                                                                             ' and digits) take a narrow 14 px. Anything else
                                                                             ' inside the root takes 28 px.
-                                                                            If Left(xs, 1) >= "(" And Left(xs, x) < ":" Then
+                                                                            If Strings.Left(xs, 1) >= "(" And Strings.Left(xs, x) < ":" Then
                                                                                 a = a + 14
                                                                                 b += 1
                                                                             Else
@@ -180,10 +180,10 @@ Partial Public Class Form31
                                                                 ' "@...@" draws its contents as one string at 16 px
                                                                 ' per character, so markup characters inside are not
                                                                 ' interpreted.
-                                                                If Left(st, 1) = "@" Then
+                                                                If Strings.Left(st, 1) = "@" Then
                                                                     st = st.Remove(0, 1) + "   "
                                                                     e = st.IndexOf("@")
-                                                                    xs = Left(st, e)
+                                                                    xs = Strings.Left(st, e)
                                                                     s = ""
                                                                     For y = 1 To xs.Length + 2
                                                                         s += " "
@@ -199,10 +199,10 @@ Partial Public Class Form31
                                                                     ' otherwise. In GDI+ angles go clockwise with y
                                                                     ' pointing down, so the sweep from 185 to 355
                                                                     ' degrees is the upper half.
-                                                                    If Left(st, 1) = "¢" Then
+                                                                    If Strings.Left(st, 1) = "¢" Then
                                                                         st = st.Remove(0, 1) + "   "
                                                                         e = st.IndexOf("¢")
-                                                                        xs = Left(st, e)
+                                                                        xs = Strings.Left(st, e)
                                                                         s = ""
                                                                         For y = 1 To xs.Length + 2
                                                                             s += " "
@@ -220,7 +220,7 @@ Partial Public Class Form31
                                                                     Else
 
                                                                         ' Plus-minus is a "+" stacked 10 px above a "-".
-                                                                        If Left(st, 1) = "Æ" Then
+                                                                        If Strings.Left(st, 1) = "Æ" Then
                                                                             g3.DrawString("+", fnt, Brushes.Black, xx + a + 3, yy - 2)
                                                                             g3.DrawString("-", fnt, Brushes.Black, xx + a + 3, yy + 8)
                                                                             a = a + 17
@@ -228,17 +228,17 @@ Partial Public Class Form31
                                                                         Else
 
                                                                             ' "^" draws a 2 in fntt on the text line.
-                                                                            If Left(st, 1) = "^" Then
+                                                                            If Strings.Left(st, 1) = "^" Then
                                                                                 g3.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy)
                                                                                 a = a + 12
                                                                                 b += 1
                                                                             Else
-                                                                                If Left(st, 1) = "Ò" Then
+                                                                                If Strings.Left(st, 1) = "Ò" Then
                                                                                     g3.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy - 12)
                                                                                     a = a + 12
                                                                                     b += 1
                                                                                 Else
-                                                                                    If Left(st, 1) = "Ó" Then
+                                                                                    If Strings.Left(st, 1) = "Ó" Then
                                                                                         g3.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy - 12)
                                                                                         a = a + 12
                                                                                         b += 1
@@ -249,17 +249,17 @@ Partial Public Class Form31
                                                                                         ' are not parsed by the outer branches. Only the
                                                                                         ' symbols handled in the two loops below have any
                                                                                         ' special meaning there.
-                                                                                        If Left(st, 1) = "#" Then
+                                                                                        If Strings.Left(st, 1) = "#" Then
                                                                                             st = st.Remove(0, 1) + "  "
                                                                                             e = st.IndexOf("/")
-                                                                                            p = Left(st, e)
+                                                                                            p = Strings.Left(st, e)
 
                                                                                             ' This long padding covers the many passes left over
                                                                                             ' once the whole fraction has been used up in one
                                                                                             ' pass.
                                                                                             st = st.Remove(0, e + 1) + "                                       　  "
                                                                                             e = st.IndexOf("#")
-                                                                                            q = Left(st, e)
+                                                                                            q = Strings.Left(st, e)
                                                                                             st = st.Remove(0, e) + "                                    　 "
 
                                                                                             a = a + 2
@@ -488,16 +488,16 @@ Partial Public Class Form31
                                                                                                 End If
                                                                                             End If
                                                                                         Else
-                                                                                            g3.DrawString(Left(st, 1), fnt, Brushes.Black, xx + a, yy)
+                                                                                            g3.DrawString(Strings.Left(st, 1), fnt, Brushes.Black, xx + a, yy)
                                                                                             ' LenB is not in this file. A character whose LenB
                                                                                             ' equals its length moves on 14 px and counts 1. Any
                                                                                             ' other character moves on 28 px, or 12 px for "°",
                                                                                             ' and counts 2.
-                                                                                            If Left(st, 1).Length = LenB(Left(st, 1)) Then
+                                                                                            If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                                                                                                 a = a + 14
                                                                                                 b += 1
                                                                                             Else
-                                                                                                If Left(st, 1) = "°" Then
+                                                                                                If Strings.Left(st, 1) = "°" Then
                                                                                                     a = a + 12
                                                                                                 Else
                                                                                                     a = a + 28

@@ -145,6 +145,13 @@ Partial Public Class Form31
     Public miti(20) As Integer
 
     ''' <summary>
+    ''' Counts Shift_JIS bytes, so a full-width character counts 2 and ASCII 1, as Form11's LenB.
+    ''' </summary>
+    Public Shared Function LenB(ByVal stTarget As String) As Integer
+        Return System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(stTarget)
+    End Function
+
+    ''' <summary>
     ''' Field initializers run before this body, so every bitmap, Graphics, font and pen already
     ''' exists when the designer builds the controls.
     ''' </summary>

@@ -29,13 +29,12 @@ Public Class Form61Tests
     <Fact>
     Public Sub AnswersOfTheFirstSetSolveItsEquations()
         Dim f = Hiraku()
-        Dim dt As New DataTable()
         f.Button1.PerformClick()
         For i = 1 To 10
             Dim kotae() As String = f.mkota(i).Split("="c)
             Dim siki As String = f.monst(i).Replace(kotae(0), "(" & kotae(1) & ")")
             Dim ryouhen() As String = siki.Split("="c)
-            Assert.Equal(CInt(dt.Compute(ryouhen(1), "")), CInt(dt.Compute(ryouhen(0), "")))
+            Assert.Equal(Atai(ryouhen(1)), Atai(ryouhen(0)))
             Assert.Equal(f.mkota(i), f.stkota(i + 20))
         Next
     End Sub

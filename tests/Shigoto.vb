@@ -89,4 +89,11 @@ Public Module Shigoto
         Assert.False(String.IsNullOrEmpty(f.monst(10)))
         Return f
     End Function
+
+    ''' <summary>
+    ''' The value of a problem made of integers, brackets, +, -, × and ÷.
+    ''' </summary>
+    Public Function Atai(ByVal siki As String) As Double
+        Return CDbl(New DataTable().Compute(siki.Replace("×", "*").Replace("÷", "/"), ""))
+    End Function
 End Module

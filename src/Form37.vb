@@ -1,0 +1,12 @@
+''' <summary>
+''' Form31's 選択4問 印刷: the problems numbered in its TextBox3 to TextBox6, with their working.
+''' </summary>
+Public Class Form37
+    Inherits MondaiInsatu
+
+    Private Sub Form37_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        With Form31
+            Insatu(Form31, .TextBox3.Text, .TextBox4.Text, .TextBox5.Text, .TextBox6.Text)
+        End With
+    End Sub
+End Class
