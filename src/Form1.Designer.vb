@@ -24,6 +24,7 @@ Partial Class Form1
         Me.Button5 = New System.Windows.Forms.Button()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
+        Me.Button6 = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'Button4
@@ -71,6 +72,15 @@ Partial Class Form1
         Me.Button2.Text = "正負の数 乗法・除法"
         Me.Button2.UseVisualStyleBackColor = True
         '
+        'Button6
+        '
+        Me.Button6.Location = New System.Drawing.Point(12, 192)
+        Me.Button6.Name = "Button6"
+        Me.Button6.Size = New System.Drawing.Size(260, 30)
+        Me.Button6.TabIndex = 5
+        Me.Button6.Text = "混合小テスト"
+        Me.Button6.UseVisualStyleBackColor = True
+        '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
@@ -81,6 +91,7 @@ Partial Class Form1
         Me.Controls.Add(Me.Button5)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Button2)
+        Me.Controls.Add(Me.Button6)
         Me.Name = "Form1"
         Me.Text = "1年小テスト"
         Me.ResumeLayout(False)
@@ -92,4 +103,5 @@ Partial Class Form1
     Friend WithEvents Button5 As System.Windows.Forms.Button
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
 End Class
