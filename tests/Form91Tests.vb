@@ -9,6 +9,9 @@ Public Class Form91Tests
     ''' then opens Form91 from the menu with its slots set to syu (0 Form11, 3 Form61, 4 Form71).
     ''' </summary>
     Private Shared Function Hiraku(ByVal ParamArray syu() As Integer) As _1年小テスト.Form91
+        For Each q As Form In {Forms.Form11, Forms.Form61, Forms.Form71}
+            q.Show()
+        Next
         Forms.Form11.Button6.PerformClick()
         Forms.Form61.Button1.PerformClick()
         Forms.Form71.Button16.PerformClick()
