@@ -136,5 +136,10 @@ Public Class Form61Tests
             Threading.Thread.Sleep(200)
         End While
         Assert.True(IO.Directory.GetFiles(pdf).Length > before)
+        ' Mono's libgdiplus may crash at exit when it finalizes a printed bitmap before the Graphics
+        ' still drawing on it, so the page's Graphics goes first here.
+        For Each namae In {"g", "img"}
+            CType(GetType(_1年小テスト.InsatuBase).GetField(namae, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Forms.Form62), IDisposable).Dispose()
+        Next
     End Sub
 End Class
