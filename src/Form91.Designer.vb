@@ -201,7 +201,7 @@ Partial Class Form91
         '
         'Button1
         '
-        Me.Button1.Location = New System.Drawing.Point(715, 432)
+        Me.Button1.Location = New System.Drawing.Point(449, 196)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(119, 30)
         Me.Button1.TabIndex = 12
@@ -212,7 +212,7 @@ Partial Class Form91
         '
         Me.GroupBox2.Controls.Add(Me.RadioButton4)
         Me.GroupBox2.Controls.Add(Me.RadioButton3)
-        Me.GroupBox2.Location = New System.Drawing.Point(695, 306)
+        Me.GroupBox2.Location = New System.Drawing.Point(430, 12)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(102, 52)
         Me.GroupBox2.TabIndex = 666
@@ -247,7 +247,7 @@ Partial Class Form91
         Me.GroupBox3.Controls.Add(Me.RadioButton40)
         Me.GroupBox3.Controls.Add(Me.Label1)
         Me.GroupBox3.Controls.Add(Me.TextBox8)
-        Me.GroupBox3.Location = New System.Drawing.Point(626, 364)
+        Me.GroupBox3.Location = New System.Drawing.Point(360, 72)
         Me.GroupBox3.Name = "GroupBox3"
         Me.GroupBox3.Size = New System.Drawing.Size(208, 61)
         Me.GroupBox3.TabIndex = 665
@@ -306,7 +306,7 @@ Partial Class Form91
         '
         Me.GroupBox1.Controls.Add(Me.RadioButton2)
         Me.GroupBox1.Controls.Add(Me.RadioButton1)
-        Me.GroupBox1.Location = New System.Drawing.Point(625, 306)
+        Me.GroupBox1.Location = New System.Drawing.Point(360, 12)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(64, 51)
         Me.GroupBox1.TabIndex = 664
@@ -339,7 +339,7 @@ Partial Class Form91
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(844, 474)
+        Me.ClientSize = New System.Drawing.Size(580, 238)
         Me.Controls.Add(Me.Button1)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label3)

@@ -50,6 +50,7 @@ Public Class Form61Tests
             Assert.True(Gyou(s.PictureBox1.Image, k, 160) > 0)
             Assert.True(Gyou(s.PictureBox1.Image, k, 160, 1040 + 50) > 0)
         Next
+        Kopi(s.PictureBox1)
     End Sub
 
     <Fact>
