@@ -73,7 +73,7 @@ Public MustInherit Class InsatuBase
     Public monstkota2(120) As String
     Public monnum As Integer
     ''' <summary>
-    ''' Form94_Load sets fonttype1 to fonttype4 from the bold or regular set before anything is
+    ''' Midasi sets fonttype1 to fonttype4 from the bold or regular set before anything is
     ''' drawn. The drawing routines read them, so calling them earlier passes a null font to
     ''' DrawString, which throws.
     ''' </summary>
