@@ -9,13 +9,14 @@ Public MustInherit Class MondaiInsatu
 
     ''' <summary>
     ''' Draws the sheet of quiz form f, its arrays read late bound as the quiz forms share no type and
-    ''' its option controls found by name, with the problems bangou: numbers 1 to 10 of its set in sheet order, an empty one skipped. The title,
-    ''' name box and type weight come from f's options. Problems are numbered (１), (２)… with odd ones
+    ''' its option controls found by name, with the problems bangou: numbers 1 to 10 of its set in
+    ''' sheet order, an empty one skipped. The title, name box and type weight come from f's options. Problems are numbered (１), (２)… with odd ones
     ''' on the left and even ones on the right; the answer half is 1040 px lower. Ten problems leave
     ''' no room for working, so each is followed by its answer; fewer are followed by their working.
     ''' </summary>
     Protected Sub Insatu(ByVal f As Object, ByVal ParamArray bangou() As String)
         Dim k, n, x, y As Integer
+        Dim gyou As String
         Dim xx As Integer = 1040
         Dim ban As New List(Of Integer)
         For Each b As String In bangou
@@ -35,8 +36,9 @@ Public MustInherit Class MondaiInsatu
             ' Rows of two, 250 px apart with room for three working lines, 160 px apart for ten.
             x = 650 * ((k - 1) Mod 2)
             y = 150 + If(ban.Count > 6, 160, 250) * ((k - 1) \ 2)
-            gyou2(x, y, "(" + StrConv(k.ToString, VbStrConv.Wide, 0) + ")  " + mondai(n), 30)
-            gyou2(x, y + xx, "(" + StrConv(k.ToString, VbStrConv.Wide, 0) + ")  " + mondai(n), 35)
+            gyou = "(" + StrConv(k.ToString, VbStrConv.Wide, 0) + ")  " + mondai(n)
+            gyou2(x, y, gyou, 30)
+            gyou2(x, y + xx, gyou, 35)
             If ban.Count > 6 Then
                 gyou2(x + 70, y + xx + 50, monkotas(n), 35)
             Else
