@@ -34,6 +34,8 @@ Partial Public Class Form11
         ' The white 30x60 tile is stretched to height bai and covers what lies under it on g3. The
         ' -10 and -13 offsets shift the brace left of and above the given point.
         g3.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
     Sub Gkakko(xx As Integer, yy As Integer, bai As Integer)
         Dim bmp1 As New Bitmap(30, 60)
@@ -42,6 +44,8 @@ Partial Public Class Form11
         g1.DrawString("{", fntc, Brushes.Black, 0, 0)
         ' This is the same drawing as Kakko, but it goes onto g instead of g3.
         g.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
 End Class

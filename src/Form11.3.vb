@@ -8,9 +8,9 @@ Partial Public Class Form11
     Sub Gyou2(xx As Integer, yy As Integer, st As String, su As Integer)
         Dim set1, set2, siz, ptr1a, lf1, lf2, i, j, k, ptr1, ptr2, ptr3, ptr4, ptr5, ptr6, ptr7, outadd As Integer
         Dim wk1, wk2, wk4, wk5, wk6 As String
+        If st = "" Then Exit Sub
         Dim bmp2 As New Bitmap(50, 100)
         Dim g1 As Graphics = Graphics.FromImage(bmp2)
-        If st = "" Then Exit Sub
         Dim fls1 As Boolean = False
         siz = 40
         ' The first row's baseline is 12 px below yy, leaving room for numerators and exponents
@@ -233,7 +233,8 @@ Partial Public Class Form11
                             ptr5 = 2
                             ptr8 = set1
                             ' ptr9 is the number of characters from the √ to the end of the
-                            ' numerator. The overbar below spans 15 px for each of them, less 7.
+                            ' numerator. The overbar below spans 15 px for each of them, less 7,
+                            ' or stops at a + or - after the root (ptr6).
                             ptr9 = wk1.Length - wk1.IndexOf("√")
                         ElseIf wk1.Substring(i, 1) = "Æ" Then
                             g.DrawString("+", fnt, Brushes.Black, set1 + lf1, yy - 14)
@@ -257,7 +258,7 @@ Partial Public Class Form11
                         End If
                     Next
                     If wk1.IndexOf("√") >= 0 Then
-                        g.DrawLine(pen1b, ptr8 + lf1, yy - 11, ptr8 + lf1 + (15 * ptr9) - 7, yy - 11)
+                        g.DrawLine(pen1b, ptr8 + lf1, yy - 11, If(ptr6 > 0, ptr6, ptr8 + (15 * ptr9) - 7) + lf1, yy - 11)
                     End If
                     For i = 0 To wk2.Length - 1
                         If wk2.Substring(i, 1) >= "a" And wk2.Substring(i, 1) <= "z" Then
@@ -396,6 +397,8 @@ Partial Public Class Form11
             End If
             st = st.Remove(0, 1)
         Next
+        g1.Dispose()
+        bmp2.Dispose()
     End Sub
 
 End Class

@@ -59,16 +59,16 @@ Partial Public Class Form11
                             s3 = s3 + " "
                         Next
                         st = st.Remove(0, iii) + s3
-                        g.DrawString(s1, fnti, Brushes.Black, xx + a + 3, yy)
+                        g3.DrawString(s1, fnti, Brushes.Black, xx + a + 3, yy)
                         a = a + s1.Length * 32
                         b = b + s1.Length
                     ElseIf Strings.Left(st, 1) = "Ò" Then
                         ' The small 2 or 3 is raised 12 px to act as an exponent.
-                        g.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy - 12)
+                        g3.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy - 12)
                         a = a + 12
                         b = b + 1
                     ElseIf Strings.Left(st, 1) = "Ó" Then
-                        g.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy - 12)
+                        g3.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy - 12)
                         a = a + 12
                         b = b + 1
                     ElseIf Strings.Left(st, 1) = "~" Then
@@ -239,7 +239,7 @@ Partial Public Class Form11
                                 ' The numerator radical sets y = 6 to widen the bar and ye = 2 to
                                 ' move the denominator right. x2 is where its overbar starts.
                                 If s1.Substring(k, 1) = "√" Then
-                                    g3.DrawString("√", fnt, Brushes.Black, x, yy - 12)
+                                    g3.DrawString("√", fnt, Brushes.Black, x + ff, yy - 12)
                                     x2 = x + 15 + 5
                                     x = x + 15 + 2
                                     y = 6
@@ -266,6 +266,7 @@ Partial Public Class Form11
                                     End If
                                 End If
                             Next
+                            If y = 6 Then g3.DrawLine(pen1b, x2 + ff, yy - 11, If(mo1 > 0, mo1, x + 5) + ff, yy - 11)
 
                             '分母
                             For k = 0 To s2.Length - 1
@@ -409,6 +410,8 @@ Partial Public Class Form11
             st = st.Remove(0, 1)
         Next
 
+        g2.Dispose()
+        CanvasBMP.Dispose()
     End Sub
     ''' <summary>
     ''' Least common multiple, found as the product divided by the greatest common divisor. Example:
@@ -418,14 +421,13 @@ Partial Public Class Form11
         Dim m, i As Integer
 
         i = 1 '最小公倍数を求める。
-        ' Divisors are tried only from 1 to 200, so m is the greatest common divisor only when it
-        ' is at most 200.
+        ' Divisors are tried from 1 to |aa|, so m is the greatest common divisor.
         Do
             If aa Mod i = 0 And bb Mod i = 0 Then
                 m = i
             End If
             i += 1
-        Loop Until i > 200
+        Loop Until i > Math.Abs(aa)
         ' m divides both values, so the division is exact before the value is stored back as an
         ' Integer.
         aa = aa / m

@@ -622,15 +622,14 @@ Partial Public Class Form11
                     a = rnd.Next(1, 11)
                     b = rnd.Next(0, 99)
             End Select
+            a1 = "(" + c1 + (a / 10).ToString + ")"
+            b1 = "(" + d1 + (b / 10).ToString + ")"
             If a = 0 Then
                 a1 = "0"
             End If
             If b = 0 Then
                 b1 = "0"
             End If
-
-            a1 = "(" + c1 + (a / 10).ToString + ")"
-            b1 = "(" + d1 + (b / 10).ToString + ")"
             mkota(kai) = (c * a * d * b / 100).ToString
             monst(kai) = a1 + "×" + b1
             stkota(kai) = mkota(kai)
@@ -797,10 +796,11 @@ Partial Public Class Form11
     End Sub
 
     Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
+        Dim n As Integer
         ' Each box may be left empty, but a filled box must hold 1 to 10. The first failing box is
         ' cleared and focused, and the handler stops before anything is copied.
         If TextBox3.Text <> "" Then
-            If Integer.Parse(TextBox3.Text) < 1 Or Integer.Parse(TextBox3.Text) > 10 Then
+            If Not Integer.TryParse(TextBox3.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox3.Text = ""
                 TextBox3.Focus()
@@ -808,7 +808,7 @@ Partial Public Class Form11
             End If
         End If
         If TextBox4.Text <> "" Then
-            If Integer.Parse(TextBox4.Text) < 1 Or Integer.Parse(TextBox4.Text) > 10 Then
+            If Not Integer.TryParse(TextBox4.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox4.Text = ""
                 TextBox4.Focus()
@@ -816,7 +816,7 @@ Partial Public Class Form11
             End If
         End If
         If TextBox5.Text <> "" Then
-            If Integer.Parse(TextBox5.Text) < 1 Or Integer.Parse(TextBox5.Text) > 10 Then
+            If Not Integer.TryParse(TextBox5.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox5.Text = ""
                 TextBox5.Focus()
@@ -824,7 +824,7 @@ Partial Public Class Form11
             End If
         End If
         If TextBox6.Text <> "" Then
-            If Integer.Parse(TextBox6.Text) < 1 Or Integer.Parse(TextBox6.Text) > 10 Then
+            If Not Integer.TryParse(TextBox6.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox6.Text = ""
                 TextBox6.Focus()
@@ -832,7 +832,7 @@ Partial Public Class Form11
             End If
         End If
         If TextBox7.Text <> "" Then
-            If Integer.Parse(TextBox7.Text) < 1 Or Integer.Parse(TextBox7.Text) > 10 Then
+            If Not Integer.TryParse(TextBox7.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox7.Text = ""
                 TextBox7.Focus()
@@ -840,7 +840,7 @@ Partial Public Class Form11
             End If
         End If
         If TextBox8.Text <> "" Then
-            If Integer.Parse(TextBox8.Text) < 1 Or Integer.Parse(TextBox8.Text) > 10 Then
+            If Not Integer.TryParse(TextBox8.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox8.Text = ""
                 TextBox8.Focus()

@@ -2,12 +2,12 @@ Partial Public Class Form11
     Inherits System.Windows.Forms.Form
 
     Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
+        Dim n As Integer
         ' An empty box is skipped. The first box out of range stops the handler before anything is
         ' copied.
         If Not TextBox3.Text = "" Then
-            ' Integer.Parse throws FormatException for text that is not a whole number, such as
-            ' "3.5".
-            If Integer.Parse(TextBox3.Text) < 1 Or Integer.Parse(TextBox3.Text) > 10 Then
+            ' Text that is not a whole number, such as "3.5", is refused like a number out of range.
+            If Not Integer.TryParse(TextBox3.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox3.Text = ""
                 TextBox3.Focus()
@@ -15,7 +15,7 @@ Partial Public Class Form11
             End If
         End If
         If Not TextBox4.Text = "" Then
-            If Integer.Parse(TextBox4.Text) < 1 Or Integer.Parse(TextBox4.Text) > 10 Then
+            If Not Integer.TryParse(TextBox4.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox4.Text = ""
                 TextBox4.Focus()
@@ -24,7 +24,7 @@ Partial Public Class Form11
         End If
 
         If Not TextBox5.Text = "" Then
-            If Integer.Parse(TextBox5.Text) < 1 Or Integer.Parse(TextBox5.Text) > 10 Then
+            If Not Integer.TryParse(TextBox5.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox5.Text = ""
                 TextBox5.Focus()
@@ -32,7 +32,7 @@ Partial Public Class Form11
             End If
         End If
         If Not TextBox6.Text = "" Then
-            If Integer.Parse(TextBox6.Text) < 1 Or Integer.Parse(TextBox6.Text) > 10 Then
+            If Not Integer.TryParse(TextBox6.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox6.Text = ""
                 TextBox6.Focus()

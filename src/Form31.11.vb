@@ -120,10 +120,11 @@ Partial Public Class Form31
                         If ak = 0 Then mkota(i) = "0"
                     End If
 
-                    If a1 = 1 Then
+                    ' The divisor's sign goes into the numerator, as in the answer.
+                    If a1 * Math.Sign(b1) = 1 Then
                         stkota(i) = "#" & taiou & "/" & Math.Abs(b1).ToString & "#"
                     Else
-                        stkota(i) = "#" & a1.ToString & taiou & "/" & Math.Abs(b1).ToString & "#"
+                        stkota(i) = "#" & (a1 * Math.Sign(b1)).ToString & taiou & "/" & Math.Abs(b1).ToString & "#"
                     End If
 
                     stkota(i + 10) = mkota(i)

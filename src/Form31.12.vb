@@ -147,6 +147,8 @@ Partial Public Class Form31
                     If j >= 0 Then r = "+" + j.ToString
 
                     mkota(i) = (c * a).ToString & l2 & r '完成の式を設定
+                    If c * a = 1 Then mkota(i) = l2 & r
+                    If c * a = -1 Then mkota(i) = "-" & l2 & r
 
                     stkota(i + 10) = mkota(i)
                     stkota(i + 20) = ""
@@ -845,9 +847,9 @@ Partial Public Class Form31
     ''' cleared and focused, and nothing is copied or opened.
     ''' </summary>
     Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
-        Dim i As Integer
+        Dim i, n As Integer
         If TextBox3.Text = "" = False Then
-            If Integer.Parse(TextBox3.Text) < 1 Or Integer.Parse(TextBox3.Text) > 10 Then
+            If Not Integer.TryParse(TextBox3.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox3.Text = ""
                 TextBox3.Focus()
@@ -855,7 +857,7 @@ Partial Public Class Form31
             End If
         End If
         If TextBox4.Text = "" = False Then
-            If Integer.Parse(TextBox4.Text) < 1 Or Integer.Parse(TextBox4.Text) > 10 Then
+            If Not Integer.TryParse(TextBox4.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox4.Text = ""
                 TextBox4.Focus()
@@ -863,7 +865,7 @@ Partial Public Class Form31
             End If
         End If
         If TextBox5.Text = "" = False Then
-            If Integer.Parse(TextBox5.Text) < 1 Or Integer.Parse(TextBox5.Text) > 10 Then
+            If Not Integer.TryParse(TextBox5.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox5.Text = ""
                 TextBox5.Focus()
@@ -871,7 +873,7 @@ Partial Public Class Form31
             End If
         End If
         If TextBox6.Text = "" = False Then
-            If Integer.Parse(TextBox6.Text) < 1 Or Integer.Parse(TextBox6.Text) > 10 Then
+            If Not Integer.TryParse(TextBox6.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox6.Text = ""
                 TextBox6.Focus()
@@ -879,7 +881,7 @@ Partial Public Class Form31
             End If
         End If
         If TextBox7.Text = "" = False Then
-            If Integer.Parse(TextBox7.Text) < 1 Or Integer.Parse(TextBox7.Text) > 10 Then
+            If Not Integer.TryParse(TextBox7.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox7.Text = ""
                 TextBox7.Focus()
@@ -887,7 +889,7 @@ Partial Public Class Form31
             End If
         End If
         If TextBox8.Text = "" = False Then
-            If Integer.Parse(TextBox8.Text) < 1 Or Integer.Parse(TextBox8.Text) > 10 Then
+            If Not Integer.TryParse(TextBox8.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox8.Text = ""
                 TextBox8.Focus()
@@ -921,9 +923,9 @@ Partial Public Class Form31
     ''' Only TextBox3 to TextBox6 are checked here before Form37 opens.
     ''' </summary>
     Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
-        Dim i As Integer
+        Dim i, n As Integer
         If TextBox3.Text = "" = False Then
-            If Integer.Parse(TextBox3.Text) < 1 Or Integer.Parse(TextBox3.Text) > 10 Then
+            If Not Integer.TryParse(TextBox3.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox3.Text = ""
                 TextBox3.Focus()
@@ -931,7 +933,7 @@ Partial Public Class Form31
             End If
         End If
         If TextBox4.Text = "" = False Then
-            If Integer.Parse(TextBox4.Text) < 1 Or Integer.Parse(TextBox4.Text) > 10 Then
+            If Not Integer.TryParse(TextBox4.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox4.Text = ""
                 TextBox4.Focus()
@@ -939,7 +941,7 @@ Partial Public Class Form31
             End If
         End If
         If TextBox5.Text = "" = False Then
-            If Integer.Parse(TextBox5.Text) < 1 Or Integer.Parse(TextBox5.Text) > 10 Then
+            If Not Integer.TryParse(TextBox5.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox5.Text = ""
                 TextBox5.Focus()
@@ -947,7 +949,7 @@ Partial Public Class Form31
             End If
         End If
         If TextBox6.Text = "" = False Then
-            If Integer.Parse(TextBox6.Text) < 1 Or Integer.Parse(TextBox6.Text) > 10 Then
+            If Not Integer.TryParse(TextBox6.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox6.Text = ""
                 TextBox6.Focus()

@@ -11,13 +11,13 @@ Partial Public Class Form31
         Dim x As Integer, y As Integer, xw As Integer, yw As Integer, yh As Integer, ir As Integer, ofs As Integer, xi As Integer
         Dim t As Integer, listA As Integer, listB As Integer, listC As Integer, listD As Integer, listE As Integer
         Dim ruiA As String, ruiB As String
-        Dim b As New Bitmap(50, 100)
-        Dim g3 As Graphics = Graphics.FromImage(b)
-
         ' Empty text draws nothing.
         If st = "" Then
             Exit Sub
         End If
+        Dim b As New Bitmap(50, 100)
+        Dim g3 As Graphics = Graphics.FromImage(b)
+
         Dim flgAli As Boolean = False
 
         yh = 40
@@ -270,10 +270,10 @@ Partial Public Class Form31
                             End If
                         Next
 
-                        ' The root bar is drawn here only when √ is not the first numerator
-                        ' character.
-                        If ruiA.IndexOf("√") > 0 Then
-                            g.DrawLine(pen1b, listA + ofs, yy - 11, listA + ofs + 15 * listB - 7, yy - 11)
+                        ' The root bar runs to a + or - after the √ (listE), or else over the
+                        ' rest of the numerator.
+                        If ruiA.IndexOf("√") >= 0 Then
+                            g.DrawLine(pen1b, listA + ofs, yy - 11, If(listE > 0, listE, listA + 15 * listB - 7) + ofs, yy - 11)
                         End If
 
                         For y = 0 To ruiB.Length - 1
@@ -433,6 +433,8 @@ Partial Public Class Form31
             st = st.Remove(0, 1)
         Next
 
+        g3.Dispose()
+        b.Dispose()
     End Sub
 
 End Class

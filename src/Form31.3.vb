@@ -59,21 +59,21 @@ Partial Public Class Form31
                             ' The closing "$" stays at the front of st on purpose, because the
                             ' Remove at the bottom of the loop takes it off.
                             st = st.Remove(0, e) + s
-                            ' A "$" section is drawn on g, not g3, in fnti, and takes 32 px per
+                            ' A "$" section is drawn on g3 in fnti, and takes 32 px per
                             ' character.
-                            g.DrawString(xs, fnti, Brushes.Black, xx + a + 3, yy)
+                            g3.DrawString(xs, fnti, Brushes.Black, xx + a + 3, yy)
                             a = a + (xs.Length * 32)
                             b += xs.Length
                         Else
 
-                            ' "Ò" and "Ó" draw a raised 2 or 3 on g, 12 px above the line.
+                            ' "Ò" and "Ó" draw a raised 2 or 3, 12 px above the line.
                             If Strings.Left(st, 1) = "Ò" Then
-                                g.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy - 12)
+                                g3.DrawString("2", fntt, Brushes.Black, xx + a + 3, yy - 12)
                                 a = a + 12
                                 b += 1
                             Else
                                 If Strings.Left(st, 1) = "Ó" Then
-                                    g.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy - 12)
+                                    g3.DrawString("3", fntt, Brushes.Black, xx + a + 3, yy - 12)
                                     a = a + 12
                                     b += 1
                                 Else
@@ -293,10 +293,10 @@ Partial Public Class Form31
                                                                                                         m = 0
                                                                                                         For y = 0 To p.Length - 1
                                                                                                             ' In a numerator the root is the literal "√"
-                                                                                                            ' character. It records where an overline would
+                                                                                                            ' character. It records where its overline will
                                                                                                             ' start (k), sets j = 6 as a flag, and sets n = 2.
                                                                                                             If p.Substring(y, 1) = "√" Then
-                                                                                                                g3.DrawString("√", fnt, Brushes.Black, i, yy - 12)
+                                                                                                                g3.DrawString("√", fnt, Brushes.Black, i + f, yy - 12)
                                                                                                                 k = i + 15 + 5
                                                                                                                 i = i + 15 + 2
                                                                                                                 j = 6
@@ -334,6 +334,7 @@ Partial Public Class Form31
                                                                                                                 End If
                                                                                                             End If
                                                                                                         Next
+                                                                                                        If j = 6 Then g3.DrawLine(pen1b, k + f, yy - 11, If(m > 0, m, i + 5) + f, yy - 11)
 
                                                                                                         ' Denominator characters sit 23 px below the
                                                                                                         ' numerator on a fixed 15 px pitch, counted from the
@@ -552,6 +553,8 @@ Partial Public Class Form31
             st = st.Remove(0, 1)
         Next
 
+        g4.Dispose()
+        bmp.Dispose()
     End Sub
 
     ''' <summary>
@@ -563,10 +566,10 @@ Partial Public Class Form31
         Dim am As Integer
         Dim i As Integer
 
-        ' The loop runs all 200 steps, so am ends as the largest common divisor in range. It is at
+        ' The loop tries every divisor of aa, so am ends as the largest common divisor. It is at
         ' least 1 because 1 divides everything, so the division below never divides by zero. If
         ' either input is 0, the result is 0.
-        For i = 1 To 200
+        For i = 1 To Math.Max(1, Math.Abs(aa))
             If aa Mod i = 0 And bb Mod i = 0 Then
                 am = i
             End If

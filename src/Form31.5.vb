@@ -72,7 +72,7 @@ Partial Public Class Form31
                             Do
                                 ' rnd.Next excludes its upper bound, so a is 2 to 16.
                                 a = rnd.Next(2, 17)
-                            Loop Until a <> 11 Or a <> 13
+                            Loop Until a <> 11 And a <> 13
                             '真分数1
                             Do
                                 b1 = rnd.Next(1, 17)
@@ -92,7 +92,7 @@ Partial Public Class Form31
                             Loop Until b2 > 1 And b1 > 1
                             Do
                                 a1 = rnd.Next(2, 17)
-                            Loop Until a1 <> 11 Or a1 <> 13
+                            Loop Until a1 <> 11 And a1 <> 13
 
                             '約分して整数になるところまで調べる（分子と分母に共通な因数があればそれで割る）
                             b3b1 = a * b2 * a1
@@ -156,7 +156,7 @@ Partial Public Class Form31
                         Do
                             Do
                                 a = rnd.Next(2, 17)
-                            Loop Until a <> 11 Or a <> 13
+                            Loop Until a <> 11 And a <> 13
                             '真分数1
                             Do
                                 b1 = rnd.Next(1, 17)
@@ -174,7 +174,7 @@ Partial Public Class Form31
                             Loop Until b2 > 1 And b1 > 1
                             Do
                                 a1 = rnd.Next(2, 17)
-                            Loop Until a1 <> 11 Or a1 <> 13
+                            Loop Until a1 <> 11 And a1 <> 13
 
                             '約分して整数になるところまで調べる（分子と分母に共通な因数があればそれで割る）
                             b3b1 = a * b2 * a1
@@ -224,7 +224,7 @@ Partial Public Class Form31
                         Do
                             Do
                                 a = rnd.Next(2, 17)
-                            Loop Until a <> 11 Or a <> 13
+                            Loop Until a <> 11 And a <> 13
                             '真分数1
                             Do
                                 b1 = rnd.Next(1, 17)
@@ -242,7 +242,7 @@ Partial Public Class Form31
                             Loop Until b2 > 1 And b1 > 1
                             Do
                                 a1 = rnd.Next(2, 17)
-                            Loop Until a1 <> 11 Or a1 <> 13
+                            Loop Until a1 <> 11 And a1 <> 13
 
                             '約分して整数になるところまで調べる（分子と分母に共通な因数があればそれで割る）
                             b3b1 = a * b2 * a1 * b2
@@ -302,7 +302,7 @@ Partial Public Class Form31
                         Do
                             Do
                                 a = rnd.Next(2, 17)
-                            Loop Until a <> 11 Or a <> 13
+                            Loop Until a <> 11 And a <> 13
                             '真分数1
                             Do
                                 b1 = rnd.Next(1, 17)
@@ -320,7 +320,7 @@ Partial Public Class Form31
                             Loop Until b2 > 1 And b1 > 1
                             Do
                                 a1 = rnd.Next(2, 17)
-                            Loop Until a1 <> 11 Or a1 <> 13
+                            Loop Until a1 <> 11 And a1 <> 13
 
                             '約分して整数になるところまで調べる（分子と分母に共通な因数があればそれで割る）
                             b3b1 = a * b2 * a1 * b2
@@ -371,7 +371,7 @@ Partial Public Class Form31
                         Do
                             Do
                                 a = rnd.Next(2, 17)
-                            Loop Until a <> 11 Or a <> 13
+                            Loop Until a <> 11 And a <> 13
                             '真分数1
                             Do
                                 b1 = rnd.Next(1, 17)
@@ -467,7 +467,7 @@ Partial Public Class Form31
                         Do
                             Do
                                 a = rnd.Next(2, 17)
-                            Loop Until a <> 11 Or a <> 13
+                            Loop Until a <> 11 And a <> 13
                             '真分数1
                             Do
                                 b1 = rnd.Next(1, 17)
@@ -559,7 +559,7 @@ Partial Public Class Form31
                         Do
                             Do
                                 a = rnd.Next(2, 17)
-                            Loop Until a <> 11 Or a <> 13
+                            Loop Until a <> 11 And a <> 13
                             '真分数1
                             Do
                                 b1 = rnd.Next(1, 17)
@@ -654,7 +654,7 @@ Partial Public Class Form31
                         Do
                             Do
                                 a = rnd.Next(2, 17)
-                            Loop Until a <> 11 Or a <> 13
+                            Loop Until a <> 11 And a <> 13
                             '真分数1
                             Do
                                 ' onaji is reused here as the repeat flag. The sign check that
@@ -955,7 +955,7 @@ Partial Public Class Form31
                                     Do
                                         ' b1 ranges 2 to 40 here, wider than a and a1.
                                         b1 = rnd.Next(2, 41)
-                                    Loop Until b1 <> 11 And b1 <> 13 And b1 <> 17 And b1 <> 19 And b1 <> 23 And b1 <> 29 And 31 And 37
+                                    Loop Until b1 <> 11 And b1 <> 13 And b1 <> 17 And b1 <> 19 And b1 <> 23 And b1 <> 29 And b1 <> 31 And b1 <> 37
                                     a1 = rnd.Next(2, 11)
                                 Loop Until a <> b1 And b1 <> a1 And a1 <> a
 

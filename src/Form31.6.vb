@@ -84,7 +84,7 @@ Partial Public Class Form31
                                 ' Next(2, 17) gives 2 to 16, so the whole-number factor is never 0
                                 ' or 1.
                                 u = rnd.Next(2, 17)
-                            Loop Until u <> 11 Or u <> 13
+                            Loop Until u <> 11 And u <> 13
 
                             Do
 
@@ -114,7 +114,7 @@ Partial Public Class Form31
 
                             Do
                                 m = rnd.Next(2, 17)
-                            Loop Until m <> 11 Or m <> 13
+                            Loop Until m <> 11 And m <> 13
 
                             ' Dividing by o/t is multiplying by t/o, so the unsigned answer is (u
                             ' × t × m) / o before reduction.
@@ -164,7 +164,7 @@ Partial Public Class Form31
 
                             Do
                                 u = rnd.Next(2, 17)
-                            Loop Until u <> 11 Or u <> 13
+                            Loop Until u <> 11 And u <> 13
 
                             Do
 
@@ -187,7 +187,7 @@ Partial Public Class Form31
 
                             Do
                                 m = rnd.Next(2, 17)
-                            Loop Until m <> 11 Or m <> 13
+                            Loop Until m <> 11 And m <> 13
 
                             x = u * t * m
                             c = o
@@ -225,7 +225,7 @@ Partial Public Class Form31
 
                             Do
                                 u = rnd.Next(2, 17)
-                            Loop Until u <> 11 Or u <> 13
+                            Loop Until u <> 11 And u <> 13
 
                             Do
 
@@ -248,7 +248,7 @@ Partial Public Class Form31
 
                             Do
                                 m = rnd.Next(2, 17)
-                            Loop Until m <> 11 Or m <> 13
+                            Loop Until m <> 11 And m <> 13
 
                             ' t appears twice and c is o × o because the divisor is squared.
                             ' Example: u = 2, m = 9, o/t = 3/2 gives 72/9 = 8.
@@ -295,7 +295,7 @@ Partial Public Class Form31
 
                             Do
                                 u = rnd.Next(2, 17)
-                            Loop Until u <> 11 Or u <> 13
+                            Loop Until u <> 11 And u <> 13
 
                             Do
 
@@ -318,7 +318,7 @@ Partial Public Class Form31
 
                             Do
                                 m = rnd.Next(2, 17)
-                            Loop Until m <> 11 Or m <> 13
+                            Loop Until m <> 11 And m <> 13
 
                             x = u * t * m * t
                             c = o * o
@@ -356,7 +356,7 @@ Partial Public Class Form31
 
                             Do
                                 u = rnd.Next(2, 17)
-                            Loop Until u <> 11 Or u <> 13
+                            Loop Until u <> 11 And u <> 13
 
                             Do
 
@@ -451,7 +451,7 @@ Partial Public Class Form31
 
                             Do
                                 u = rnd.Next(2, 17)
-                            Loop Until u <> 11 Or u <> 13
+                            Loop Until u <> 11 And u <> 13
 
                             Do
 
@@ -540,7 +540,7 @@ Partial Public Class Form31
 
                             Do
                                 u = rnd.Next(2, 17)
-                            Loop Until u <> 11 Or u <> 13
+                            Loop Until u <> 11 And u <> 13
 
                             Do
 
@@ -632,7 +632,7 @@ Partial Public Class Form31
 
                             Do
                                 u = rnd.Next(2, 17)
-                            Loop Until u <> 11 Or u <> 13
+                            Loop Until u <> 11 And u <> 13
 
                             Do
                                 ' tasu is reused here as a retry flag. It must be cleared before
@@ -681,7 +681,7 @@ Partial Public Class Form31
                                 If o = m And t = s Then
                                     tasu = 1
                                 End If
-                            Loop While tasu = 1
+                            Loop While tasu = True
                             x = u * t * t * m
                             c = o * o * s
                             u3 = 1
@@ -918,7 +918,7 @@ Partial Public Class Form31
 
                                 Do
                                     o = rnd.Next(2, 41)
-                                Loop Until o <> 11 And o <> 13 And o <> 17 And o <> 19 And o <> 23 And o <> 29 And 31 And 37
+                                Loop Until o <> 11 And o <> 13 And o <> 17 And o <> 19 And o <> 23 And o <> 29 And o <> 31 And o <> 37
 
 
                                 m = rnd.Next(2, 11)

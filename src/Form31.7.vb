@@ -680,7 +680,7 @@ Partial Public Class Form31
                             End If
 
 
-                        Loop Until mkota(mon) < 100
+                        Loop Until Math.Abs(Integer.Parse(mkota(mon))) < 100
 
                 End Select
 

@@ -1121,10 +1121,8 @@ Partial Public Class Form31
                         If (b * k / e + c * k / f) < 0 Then
                             stkota(S1 + 10) = A1 & "÷Í" & "-#" & Math.Abs(b * k / e + c * k / f).ToString & "/" & k.ToString & "#Ì"
                             ' The second working line continues with A6 times the flipped bracket,
-                            ' k over the bracket total. The leading minus follows whatever
-                            ' mojiretu holds at this point, and each fraction step above reassigns
-                            ' mojiretu.
-                            If mojiretu = "-" Then
+                            ' k over the bracket total, with the sign of the answer h.
+                            If h < 0 Then
                                 stkota(S1 + 10) = stkota(S1 + 10) & "=" & "-" & A6 & "×#" & k.ToString & "/" & Math.Abs(b * k / e + c * k / f).ToString & "#"
                             Else
                                 stkota(S1 + 10) = stkota(S1 + 10) & "=" & A6 & "×#" & k.ToString & "/" & Math.Abs(b * k / e + c * k / f).ToString & "#"
@@ -1132,7 +1130,7 @@ Partial Public Class Form31
 
                         Else
                             stkota(S1 + 10) = A1 & "÷#" & Math.Abs(b * k / e + c * k / f).ToString & "/" & k.ToString & "#"
-                            If mojiretu = "-" Then
+                            If h < 0 Then
                                 stkota(S1 + 10) = stkota(S1 + 10) & "=" & "-" & A6 & "×#" & k.ToString & "/" & Math.Abs(b * k / e + c * k / f).ToString & "#"
                             Else
                                 stkota(S1 + 10) = stkota(S1 + 10) & "=" & A6 & "×#" & k.ToString & "/" & Math.Abs(b * k / e + c * k / f).ToString & "#"

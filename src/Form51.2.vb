@@ -37,6 +37,8 @@ Partial Public Class Form51
         ' 60-pixel bitmap is stretched to it at width 30, so bai 120 doubles the brace. The white
         ' fill covers whatever lies beneath.
         g3.DrawImage(bmp2, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        bmp2.Dispose()
     End Sub
 
     Sub Gkakko(ByVal xx As Integer, ByVal yy As Integer, ByVal bai As Integer)
@@ -47,5 +49,7 @@ Partial Public Class Form51
         ' Me. is required because the local g above hides the form's field. Without it the brace
         ' would be drawn back onto its own bitmap.
         Me.g.DrawImage(bmp2, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        bmp2.Dispose()
     End Sub
 End Class

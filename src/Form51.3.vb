@@ -11,17 +11,17 @@ Partial Public Class Form51
         Dim i, j, i0, i1, mizoue As Integer
         Dim stri, strii, stri00, stri000, stri0, stri1, stri2, buf0, nn, a, b, c, d, e, kk, tatemizo As Integer
         Dim stx, sty As String
+        ' An empty st draws nothing. Nothing also takes this exit, because VB compares Nothing as
+        ' equal to "".
+        If st = "" Then
+            Exit Sub
+        End If
         ' Brackets are drawn into this 50 x 100 bitmap and then stretched to 50 x 200, doubling
         ' their height so they reach past a stacked fraction. Each bracket repaints the bitmap
         ' white first. The whole 50 x 200 white block is then copied onto g, covering anything
         ' already drawn in that area.
         Dim api As Bitmap = New Bitmap(50, 100)    ''新しいBitmapオブジェクトを作成する
         Dim apig As Graphics = Graphics.FromImage(api)   ''ImageオブジェクトのGraphicsオブジェクトを作成する
-        ' An empty st draws nothing. Nothing also takes this exit, because VB compares Nothing as
-        ' equal to "".
-        If st = "" Then
-            Exit Sub
-        End If
         Dim over As Boolean = False
         changyou = 40   ''行間隔
         ' Text is drawn 12 px below the given yy. This keeps raised digits at yy - 12 and fraction
@@ -337,8 +337,8 @@ Partial Public Class Form51
                                                                                                                 End If
                                                                                                             End If
                                                                                                         Next b
-                                                                                                        If stx.IndexOf("√") > 0 Then
-                                                                                                            g.DrawLine(pen1b, i0 + stri, yy - 11, i0 + stri + 15 * i1 - 7, yy - 11)
+                                                                                                        If stx.IndexOf("√") >= 0 Then
+                                                                                                            g.DrawLine(pen1b, i0 + stri, yy - 11, If(stri000 > 0, stri000, i0 + 15 * i1 - 7) + stri, yy - 11)
                                                                                                         End If
                                                                                                         ' Bottom-row characters are spaced 15 px apart,
                                                                                                         ' starting at xx + sx + 5.
@@ -546,6 +546,8 @@ Partial Public Class Form51
             st = st.Remove(0, 1)
         Next i
 
+        apig.Dispose()
+        api.Dispose()
     End Sub
     ''************************************************
 

@@ -3,7 +3,7 @@ Partial Public Class Form51
 
     ''' <summary>
     ''' Draws st from (xx, yy), reading marker characters branch by branch, and wraps as set by su.
-    ''' g, g3, fnt, fnti, fntcc, fntt and pen1b must be assigned before the call, and st must not be
+    ''' g3, fnt, fnti, fntcc, fntt and pen1b must be assigned before the call, and st must not be
     ''' Nothing. An empty st draws nothing. yy and st are ByVal, so the caller's values stay
     ''' unchanged.
     ''' </summary>
@@ -64,21 +64,21 @@ Partial Public Class Form51
                                 zzz += " "
                             Next
                             st = st.Remove(0, cc) + zzz
-                            ' A $ group is drawn in one call with fnti on g, not g3. It advances
+                            ' A $ group is drawn in one call with fnti on g3. It advances
                             ' 32 pixels and one column per character.
-                            g.DrawString(zz, fnti, Brushes.Black, xx + xxx + 3, yy)
+                            g3.DrawString(zz, fnti, Brushes.Black, xx + xxx + 3, yy)
                             xxx += zz.Length * 32
                             gyo += zz.Length
                         Else
                             ' Ò and Ó draw a small 2 or 3 on g, raised 12 pixels. ~ and ¡ below
                             ' draw a small 3 or 4 on g3 on the line itself, without raising.
                             If Microsoft.VisualBasic.Left(st, 1) = "Ò" Then
-                                g.DrawString("2", fntt, Brushes.Black, xx + xxx + 3, yy - 12)
+                                g3.DrawString("2", fntt, Brushes.Black, xx + xxx + 3, yy - 12)
                                 xxx += 12
                                 gyo += 1
                             Else
                                 If Microsoft.VisualBasic.Left(st, 1) = "Ó" Then
-                                    g.DrawString("3", fntt, Brushes.Black, xx + xxx + 3, yy - 12)
+                                    g3.DrawString("3", fntt, Brushes.Black, xx + xxx + 3, yy - 12)
                                     xxx += 12
                                     gyo += 1
                                 Else
@@ -293,7 +293,7 @@ Partial Public Class Form51
                                                                                                             ' and advance width, and nn = 2, the denominator
                                                                                                             ' shift.
                                                                                                             If zz.Substring(J, 1) = "√" Then
-                                                                                                                g3.DrawString("√", fnt, Brushes.Black, ii, yy - 12)
+                                                                                                                g3.DrawString("√", fnt, Brushes.Black, ii + fff, yy - 12)
                                                                                                                 kk = ii + 15 + 5
                                                                                                                 ii += 15 + 2
                                                                                                                 jj = 6
@@ -327,6 +327,7 @@ Partial Public Class Form51
                                                                                                                 End If
                                                                                                             End If
                                                                                                         Next
+                                                                                                        If jj = 6 Then g3.DrawLine(pen1b, kk + fff, yy - 11, If(mm > 0, mm, ii + 5) + fff, yy - 11)
                                                                                                         For K = 0 To zzz.Length - 1
                                                                                                             If zzz.Substring(K, 1) >= "a" And zzz.Substring(K, 1) <= "z" Then
                                                                                                                 g3.DrawString(zzz.Substring(K, 1), fntcc, Brushes.Black, xx + xxx + 5 + 15 * K, 23 + yy - 12 - 5 + 2)
@@ -532,6 +533,8 @@ Partial Public Class Form51
 
         Next
 
+        gbmp.Dispose()
+        bmp.Dispose()
     End Sub
 
     ''' <summary>
@@ -548,7 +551,7 @@ Partial Public Class Form51
                 cc = ff
             End If
             ff += 1
-        Loop Until ff > 200
+        Loop Until ff > Math.Abs(aa)
         ' cc divides both numbers, so the divisions come out whole and nothing is lost when the
         ' result goes back to Integer.
         dd = aa / cc : ee = bb / cc

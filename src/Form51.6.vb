@@ -561,10 +561,10 @@ Partial Public Class Form51
                     Case Is > 1
                         k2 = "+" & i.ToString & moji
                 End Select
-                If c < 0 Then
-                    k6 = c.ToString
+                If i < 0 Then
+                    k6 = i.ToString
                 Else
-                    k6 = "+" & c.ToString
+                    k6 = "+" & i.ToString
                 End If
             Else
                 If c < 0 Then kk = "-" Else kk = "+"

@@ -127,6 +127,8 @@ Public Class Form61
         cg4.FillRectangle(Brushes.White, 0, 0, 30, 60)
         cg4.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(civ4, xx - 10, yy - 13, 30, bai)
+        cg4.Dispose()
+        civ4.Dispose()
     End Sub
     ''' <summary>
     ''' Same as Kakko, but drawn onto img.
@@ -137,6 +139,8 @@ Public Class Form61
         cg4.FillRectangle(Brushes.White, 0, 0, 30, 60)
         cg4.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(civ4, xx - 10, yy - 13, 30, bai)
+        cg4.Dispose()
+        civ4.Dispose()
     End Sub
     ''' <summary>
     ''' Draws one line of markup into img through g, starting at (xx, yy + 12) and moving down 40 px
@@ -147,9 +151,9 @@ Public Class Form61
         Dim moji, gyou, sa, sa2, aa, bb, a2, a3, a4, hh, ss, mlen, mlen2 As Integer
         Dim rootx, rootlen As Integer
         Dim staa, stbb, stcc, stdd As String
+        If st = "" Then Exit Sub
         Dim b4 As New Bitmap(50, 100)
         Dim g4 As Graphics = Graphics.FromImage(b4)
-        If st = "" Then Exit Sub
         Dim ver As Boolean = False
 
         gyou = 40
@@ -389,11 +393,11 @@ Public Class Form61
                                     End If
                                 End If
                             Next
-                            ' The overline is drawn only when √ is not the first numerator
-                            ' character, because the test is IndexOf > 0.
-                            If staa.IndexOf("√") > 0 Then
+                            ' The overline runs to a + or - after the √ (a4), or else to the end
+                            ' of the numerator.
+                            If staa.IndexOf("√") >= 0 Then
 
-                                g.DrawLine(pen1b, rootx + mlen, yy - 11, rootx + mlen + 15 * rootlen - 7, yy - 11)
+                                g.DrawLine(pen1b, rootx + mlen, yy - 11, If(a4 > 0, a4, rootx + 15 * rootlen - 7) + mlen, yy - 11)
                             End If
 
                             ' ß and á in a denominator draw a root sign with a 10 or 25 px
@@ -545,6 +549,8 @@ Public Class Form61
             st = st.Remove(0, 1)
         Next
 
+        g4.Dispose()
+        b4.Dispose()
     End Sub
 
     ''' <summary>
@@ -585,15 +591,15 @@ Public Class Form61
                     stbb = stbb & " "
                 Next
                 st = st.Remove(0, aa) & stbb
-                g.DrawString(staa, fnti, Brushes.Black, xx + moji + 3, yy)
+                g3.DrawString(staa, fnti, Brushes.Black, xx + moji + 3, yy)
                 moji = moji + staa.Length * 32
                 sa = sa + staa.Length
             ElseIf Strings.Left(st, 1) = "Ò" Then
-                g.DrawString("2", fntt, Brushes.Black, xx + moji + 3, yy - 12)
+                g3.DrawString("2", fntt, Brushes.Black, xx + moji + 3, yy - 12)
                 moji = moji + 12
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ó" Then
-                g.DrawString("3", fntt, Brushes.Black, xx + moji + 3, yy - 12)
+                g3.DrawString("3", fntt, Brushes.Black, xx + moji + 3, yy - 12)
                 moji = moji + 12
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "~" Then
@@ -755,7 +761,7 @@ Public Class Form61
                             a4 = 0
                             For j = 0 To staa.Length - 1
                                 If staa.Substring(j, 1) = "√" Then
-                                    g3.DrawString("√", fnt, Brushes.Black, hh, yy - 12)
+                                    g3.DrawString("√", fnt, Brushes.Black, hh + mlen, yy - 12)
                                     mlen2 = hh + 20
                                     hh = hh + 17
                                     a3 = 6
@@ -782,6 +788,7 @@ Public Class Form61
                                     End If
                                 End If
                             Next
+                            If a3 = 6 Then g3.DrawLine(pen1b, mlen2 + mlen, yy - 11, If(a4 > 0, a4, hh + 5) + mlen, yy - 11)
 
                             For j = 0 To stbb.Length - 1
                                 If stbb.Substring(j, 1) >= "a" And stbb.Substring(j, 1) <= "z" Then
@@ -914,6 +921,8 @@ Public Class Form61
             End If
             st = st.Remove(0, 1)
         Next
+        g4.Dispose()
+        b4.Dispose()
     End Sub
 
     ''' <summary>
@@ -925,7 +934,7 @@ Public Class Form61
     Function Smallbai(ByVal aa As Integer, ByVal bb As Integer) As Integer
         Dim i As Integer
         Dim ss As Integer
-        For i = 1 To 200
+        For i = 1 To Math.Max(1, Math.Abs(aa))
             If aa Mod i = 0 And bb Mod i = 0 Then
                 ss = i
             End If
@@ -2490,8 +2499,9 @@ Public Class Form61
     ''' and focused, and nothing is opened. Blank boxes pass.
     ''' </summary>
     Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
+        Dim n As Integer
         If TextBox3.Text <> "" Then
-            If Integer.Parse(TextBox3.Text) < 1 Or Integer.Parse(TextBox3.Text) > 10 Then
+            If Not Integer.TryParse(TextBox3.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox3.Text = ""
                 TextBox3.Focus()
@@ -2499,7 +2509,7 @@ Public Class Form61
             End If
         End If
         If TextBox4.Text <> "" Then
-            If Integer.Parse(TextBox4.Text) < 1 Or Integer.Parse(TextBox4.Text) > 10 Then
+            If Not Integer.TryParse(TextBox4.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox4.Text = ""
                 TextBox4.Focus()
@@ -2508,7 +2518,7 @@ Public Class Form61
         End If
 
         If TextBox5.Text <> "" Then
-            If Integer.Parse(TextBox5.Text) < 1 Or Integer.Parse(TextBox5.Text) > 10 Then
+            If Not Integer.TryParse(TextBox5.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox5.Text = ""
                 TextBox5.Focus()
@@ -2516,7 +2526,7 @@ Public Class Form61
             End If
         End If
         If TextBox6.Text <> "" Then
-            If Integer.Parse(TextBox6.Text) < 1 Or Integer.Parse(TextBox6.Text) > 10 Then
+            If Not Integer.TryParse(TextBox6.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox6.Text = ""
                 TextBox6.Focus()
@@ -2524,7 +2534,7 @@ Public Class Form61
             End If
         End If
         If TextBox7.Text <> "" Then
-            If Integer.Parse(TextBox7.Text) < 1 Or Integer.Parse(TextBox7.Text) > 10 Then
+            If Not Integer.TryParse(TextBox7.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox7.Text = ""
                 TextBox7.Focus()
@@ -2532,7 +2542,7 @@ Public Class Form61
             End If
         End If
         If TextBox8.Text <> "" Then
-            If Integer.Parse(TextBox8.Text) < 1 Or Integer.Parse(TextBox8.Text) > 10 Then
+            If Not Integer.TryParse(TextBox8.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox8.Text = ""
                 TextBox8.Focus()
@@ -2570,8 +2580,9 @@ Public Class Form61
     ''' Only TextBox3..6 are checked before Form67 opens.
     ''' </summary>
     Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
+        Dim n As Integer
         If TextBox3.Text <> "" Then
-            If Integer.Parse(TextBox3.Text) < 1 Or Integer.Parse(TextBox3.Text) > 10 Then
+            If Not Integer.TryParse(TextBox3.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox3.Text = ""
                 TextBox3.Focus()
@@ -2579,7 +2590,7 @@ Public Class Form61
             End If
         End If
         If TextBox4.Text <> "" Then
-            If Integer.Parse(TextBox4.Text) < 1 Or Integer.Parse(TextBox4.Text) > 10 Then
+            If Not Integer.TryParse(TextBox4.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox4.Text = ""
                 TextBox4.Focus()
@@ -2588,7 +2599,7 @@ Public Class Form61
         End If
 
         If TextBox5.Text <> "" Then
-            If Integer.Parse(TextBox5.Text) < 1 Or Integer.Parse(TextBox5.Text) > 10 Then
+            If Not Integer.TryParse(TextBox5.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox5.Text = ""
                 TextBox5.Focus()
@@ -2596,7 +2607,7 @@ Public Class Form61
             End If
         End If
         If TextBox6.Text <> "" Then
-            If Integer.Parse(TextBox6.Text) < 1 Or Integer.Parse(TextBox6.Text) > 10 Then
+            If Not Integer.TryParse(TextBox6.Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox6.Text = ""
                 TextBox6.Focus()

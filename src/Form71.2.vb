@@ -53,6 +53,8 @@ ByVal iLength As Integer) As String
         g3.DrawImage(bm, xx - 10, yy - 13, 30, bai)
 
 
+        g4.Dispose()
+        bm.Dispose()
     End Sub
 
     ''' <summary>
@@ -67,6 +69,8 @@ ByVal iLength As Integer) As String
         g.DrawImage(bm, xx - 10, yy - 13, 30, bai)
 
 
+        g4.Dispose()
+        bm.Dispose()
     End Sub
 
 

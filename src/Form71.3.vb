@@ -24,12 +24,12 @@ Partial Public Class Form71
 
         Dim bm As Bitmap
 
+        If st = "" Then Exit Sub
+
         ' Scratch bitmap for tall brackets. A glyph drawn into this 50x100 image is stretched to
         ' 50x200 on the form, so the bracket spans both rows of a stacked fraction.
         bm = New Bitmap(50, 100)   'Bitmapオブジェクトを作成
         Dim bg As Graphics = Graphics.FromImage(bm)
-
-        If st = "" Then Exit Sub
 
         Dim sq As Boolean = False
 
@@ -269,7 +269,7 @@ Partial Public Class Form71
                                 len3 = gg11
                                 ' kari counts the characters from the √ to the end of the top row.
                                 ' The overline below is 15 * kari - 7 px long, so √23 gives 3 * 15
-                                ' - 7 = 38 px.
+                                ' - 7 = 38 px, unless a + or - after the root ends it (gg111).
                                 kari = txt1.Length - txt1.IndexOf("√")
                             ElseIf txt1.Substring(zz1, 1) = "Æ" Then  'プラスマイナスのとき
                                 g.DrawString("+", fnt, Brushes.Black, gg11 + gg3, yy - 14)
@@ -292,7 +292,7 @@ Partial Public Class Form71
                             End If
                         Next
 
-                        If txt1.IndexOf("√") > 0 Then g.DrawLine(pen1b, len3 + gg3, yy - 11, len3 + gg3 + 15 * kari - 7, yy - 11)
+                        If txt1.IndexOf("√") >= 0 Then g.DrawLine(pen1b, len3 + gg3, yy - 11, If(gg111 > 0, gg111, len3 + 15 * kari - 7) + gg3, yy - 11)
 
                         For zy = 0 To txt2.Length - 1
                             If txt2.Substring(zy, 1) >= "a" And txt2.Substring(zy, 1) <= "z" Then   'アルファベット小文字のとき
@@ -458,6 +458,8 @@ Partial Public Class Form71
             st = st.Remove(0, 1)
 
         Next
+        bg.Dispose()
+        bm.Dispose()
     End Sub
 
 End Class

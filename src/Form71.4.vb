@@ -3,8 +3,8 @@ Partial Public Class Form71
 
     ''' <summary>
     ''' Draws st starting at (xx, yy + 12), reading one marker or character per pass and moving down
-    ''' 40 px whenever su is reached. g, g3, the fonts and pen1b must already be set; most output
-    ''' goes to g3.
+    ''' 40 px whenever su is reached. g3, the fonts and pen1b must already be set; the output goes
+    ''' to g3.
     ''' </summary>
     Public Sub Gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
         Dim cx As Integer, xx1 As Integer, kyori As Integer, i As Integer
@@ -59,17 +59,17 @@ Partial Public Class Form71
                 Next
                 st = st.Remove(0, xx2)
                 st = st + tty2
-                g.DrawString(tty, fnti, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy))
+                g3.DrawString(tty, fnti, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy))
                 ' Italic text advances 32 px per character, twice the width used for @ and ¢ text.
                 xx1 = xx1 + tty.Length * 32
                 su2 = su2 + tty.Length
 
             ElseIf Strings.Left(st, 1) = "Ò" Then 'round
-                g.DrawString("2", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 12))
+                g3.DrawString("2", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 12))
                 xx1 = xx1 + 12
                 su2 = su2 + 1
             ElseIf Strings.Left(st, 1) = "Ó" Then 'round
-                g.DrawString("3", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 12))
+                g3.DrawString("3", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 12))
                 xx1 = xx1 + 12
                 su2 = su2 + 1
             ElseIf Strings.Left(st, 1) = "~" Then '塗りつぶし新修正
@@ -256,7 +256,7 @@ Partial Public Class Form71
                         keta2 = 0
                         For i = 0 To tty.Length - 1
                             If tty.Substring(i, 1) = "√" Then 'tty=small
-                                g3.DrawString("√", fnt, Brushes.Black, CSng(xx2), CSng(cy - 12))
+                                g3.DrawString("√", fnt, Brushes.Black, CSng(xx2 + keta3), CSng(cy - 12))
                                 ' A √ in the numerator widens the fraction bar by tempx = 6 and
                                 ' shifts the denominator right by keta2 = 2.
                                 hh2 = xx2 + 15 + 5
@@ -287,6 +287,7 @@ Partial Public Class Form71
                                 End If
                             End If
                         Next
+                        If tempx = 6 Then g3.DrawLine(pen1b, hh2 + keta3, cy - 11, If(su5 > 0, su5, xx2 + 5) + keta3, cy - 11)
                         '----------small分数の分母の表示---------
                         For i = 0 To tty2.Length - 1
                             If tty2.Substring(i, 1) >= "a" And tty2.Substring(i, 1) <= "z" Then 'tty=small
@@ -443,6 +444,8 @@ Partial Public Class Form71
 
         Next
 
+        g2.Dispose()
+        myBitmap.Dispose()
     End Sub
 
     ''' <summary>
@@ -453,10 +456,9 @@ Partial Public Class Form71
 
         Dim m As Integer, n As Integer, sm As Integer
         sm = 1
-        ' Divisors above 200 are never tried, so m is the largest common divisor not over 200. m
-        ' is at least 1, since every value is divisible by 1. If either argument is 0, the result
-        ' is 0.
-        Do While sm <= 200
+        ' Every divisor of aa is tried, so m is the largest common divisor. m is at least 1, since
+        ' every value is divisible by 1. If either argument is 0, the result is 0.
+        Do While sm <= Math.Max(1, Math.Abs(aa))
             If aa Mod sm = 0 And bb Mod sm = 0 Then
                 m = sm
             End If

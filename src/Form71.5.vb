@@ -49,7 +49,8 @@ Partial Public Class Form71
                 kotae(0) = "y"
             End If
 
-            ' Problems are redrawn until the left constant stays within two digits, |k5| < 100.
+            ' Problems are redrawn until the left constant is nonzero and stays within two digits,
+            ' 0 < |k5| < 100.
             Do
                 Do
                     s1a = rnd.Next(1, 10)
@@ -113,7 +114,7 @@ Partial Public Class Form71
                 ' k4=-2, k6=4 gives k5=-2 and "2x-2=3(x-2)" with x=4.
                 k5 = (k3 * (s2a * k6 + k4) - k6 * s1a)
 
-            Loop Until Math.Abs(k5) < 100
+            Loop Until Math.Abs(k5) < 100 And k5 <> 0
 
             If k5 <= 0 Then
                 kotae(1) = k5.ToString

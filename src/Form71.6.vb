@@ -137,9 +137,9 @@ Partial Public Class Form71
                     f = -1 * f
                 End If
                 g2 = 1
-                ' This keeps the largest common divisor of e and f up to 150. When e is 0 every l
-                ' divides it, so the answer reduces to 0 over 1 whenever f is at most 150.
-                For l = 1 To 150
+                ' This keeps the largest common divisor of e and f. When e is 0 every l divides it,
+                ' so the answer reduces to 0 over 1.
+                For l = 1 To f
                     If e Mod l = 0 And f Mod l = 0 Then
                         g2 = l
                     End If

@@ -656,9 +656,10 @@ RETRY24:
     ''' form opens. Empty boxes pass.
     ''' </summary>
     Private Sub Button13_Click(sender As Object, e As EventArgs) Handles Button13.Click
-        ' The empty test comes first because Integer.Parse throws on an empty string.
+        Dim n As Integer
+        ' The empty test comes first because an empty box is skipped, not refused.
         If TextBox3.Text <> "" Then
-            If Integer.Parse(TextBox3.Text) > 10 Or Integer.Parse(TextBox3.Text) < 1 Then
+            If Not Integer.TryParse(TextBox3.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox3.Text = ""
                 TextBox3.Focus()
@@ -667,7 +668,7 @@ RETRY24:
         End If
 
         If TextBox4.Text <> "" Then
-            If Integer.Parse(TextBox4.Text) > 10 Or Integer.Parse(TextBox4.Text) < 1 Then
+            If Not Integer.TryParse(TextBox4.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox4.Text = ""
                 TextBox4.Focus()
@@ -676,7 +677,7 @@ RETRY24:
         End If
 
         If TextBox5.Text <> "" Then
-            If Integer.Parse(TextBox5.Text) > 10 Or Integer.Parse(TextBox5.Text) < 1 Then
+            If Not Integer.TryParse(TextBox5.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox5.Text = ""
                 TextBox5.Focus()
@@ -685,7 +686,7 @@ RETRY24:
         End If
 
         If TextBox6.Text <> "" Then
-            If Integer.Parse(TextBox6.Text) > 10 Or Integer.Parse(TextBox6.Text) < 1 Then
+            If Not Integer.TryParse(TextBox6.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox6.Text = ""
                 TextBox6.Focus()
@@ -694,7 +695,7 @@ RETRY24:
         End If
 
         If TextBox7.Text <> "" Then
-            If Integer.Parse(TextBox7.Text) > 10 Or Integer.Parse(TextBox7.Text) < 1 Then
+            If Not Integer.TryParse(TextBox7.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox7.Text = ""
                 TextBox7.Focus()
@@ -703,7 +704,7 @@ RETRY24:
         End If
 
         If TextBox8.Text <> "" Then
-            If Integer.Parse(TextBox8.Text) > 10 Or Integer.Parse(TextBox8.Text) < 1 Then
+            If Not Integer.TryParse(TextBox8.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox8.Text = ""
                 TextBox8.Focus()
@@ -737,8 +738,9 @@ RETRY24:
     ''' Same range check as Button13, but only TextBox3 to TextBox6 are checked before Form77 opens.
     ''' </summary>
     Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
+        Dim n As Integer
         If TextBox3.Text <> "" Then
-            If Integer.Parse(TextBox3.Text) > 10 Or Integer.Parse(TextBox3.Text) < 1 Then
+            If Not Integer.TryParse(TextBox3.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox3.Text = ""
                 TextBox3.Focus()
@@ -747,7 +749,7 @@ RETRY24:
         End If
 
         If TextBox4.Text <> "" Then
-            If Integer.Parse(TextBox4.Text) > 10 Or Integer.Parse(TextBox4.Text) < 1 Then
+            If Not Integer.TryParse(TextBox4.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox4.Text = ""
                 TextBox4.Focus()
@@ -756,7 +758,7 @@ RETRY24:
         End If
 
         If TextBox5.Text <> "" Then
-            If Integer.Parse(TextBox5.Text) > 10 Or Integer.Parse(TextBox5.Text) < 1 Then
+            If Not Integer.TryParse(TextBox5.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox5.Text = ""
                 TextBox5.Focus()
@@ -765,7 +767,7 @@ RETRY24:
         End If
 
         If TextBox6.Text <> "" Then
-            If Integer.Parse(TextBox6.Text) > 10 Or Integer.Parse(TextBox6.Text) < 1 Then
+            If Not Integer.TryParse(TextBox6.Text, n) Or n > 10 Or n < 1 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 TextBox6.Text = ""
                 TextBox6.Focus()

@@ -47,7 +47,7 @@ Public Class Form91
         Dim combos() As ComboBox = {ComboBox1, ComboBox2, ComboBox3, ComboBox4, ComboBox5, ComboBox6}
         Dim i, n As Integer
         For i = 0 To 5
-            If Val(boxes(i).Text) < 1 Or Val(boxes(i).Text) > 10 Then
+            If Not Integer.TryParse(boxes(i).Text, n) Or n < 1 Or n > 10 Then
                 MessageBox.Show("1～10の数字を入力して下さい。")
                 boxes(i).Text = ""
                 boxes(i).Focus()

@@ -168,6 +168,8 @@ Public MustInherit Class InsatuBase
         g.FillRectangle(Brushes.White, 0, 0, 30, 60)
         g.DrawString("{", fntc, Brushes.Black, 0, 0)
         g3.DrawImage(img, xx - 10, yy - 13, 30, bai)
+        g.Dispose()
+        img.Dispose()
     End Sub
     ''' <summary>
     ''' Same as kakko but drawn on the page g.
@@ -178,6 +180,8 @@ Public MustInherit Class InsatuBase
         kg.FillRectangle(Brushes.White, 0, 0, 30, 60)
         kg.DrawString("{", fntc, Brushes.Black, 0, 0)
         g.DrawImage(kimg, xx - 10, yy - 13, 30, bai)
+        kg.Dispose()
+        kimg.Dispose()
     End Sub
     ''' <summary>
     ''' Draws the markup string st on the page starting at (xx, yy) and wraps it. su is the line
@@ -457,8 +461,8 @@ Public MustInherit Class InsatuBase
                                 If mport1.Substring(k, 1) = "+" Or mport1.Substring(k, 1) = "-" Then sh = n + 5 - 14
                             End If
                         Next
-                        If mport1.IndexOf("√") > 0 Then
-                            g.DrawLine(pen1b, xpa + ofs, yy - 11, xpa + ofs + 15 * ypa - 7, yy - 11)
+                        If mport1.IndexOf("√") >= 0 Then
+                            g.DrawLine(pen1b, xpa + ofs, yy - 11, If(sh > 0, sh, xpa + 15 * ypa - 7) + ofs, yy - 11)
                         End If
                         ' The denominator is drawn 23 pixels below the numerator row, and each
                         ' character takes a fixed 15 pixels.
@@ -610,11 +614,12 @@ Public MustInherit Class InsatuBase
             st = st.Remove(0, 1)
         Next
 
+        g6.Dispose()
+        img6.Dispose()
     End Sub
     ''' <summary>
-    ''' Uses the same markup and wrapping rules as gyou2 but draws onto g3. The exceptions are $
-    ''' runs and raised Ò and Ó exponents, which go to the page g. There is no Þ or Ý handling, and
-    ''' denominators have no ß or á handling.
+    ''' Uses the same markup and wrapping rules as gyou2 but draws onto g3. There is no Þ or Ý
+    ''' handling, and denominators have no ß or á handling.
     ''' </summary>
     Public Sub gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
         ' Left(st,1)と@を"と変更    su=行の制限長さ、小文字の半分で数える
@@ -652,15 +657,15 @@ Public MustInherit Class InsatuBase
                     ss = ss + " "
                 Next
                 st = st.Remove(0, k) + ss
-                g.DrawString(mport1, fnti, Brushes.Black, xx + xp + 3, yy)
+                g3.DrawString(mport1, fnti, Brushes.Black, xx + xp + 3, yy)
                 xp = xp + mport1.Length * 32
                 s = s + mport1.Length
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ò" Then
-                g.DrawString("2", fonttype2, Brushes.Black, xx + xp + 3, yy - 12)
+                g3.DrawString("2", fonttype2, Brushes.Black, xx + xp + 3, yy - 12)
                 xp = xp + 12
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ó" Then
-                g.DrawString("3", fonttype2, Brushes.Black, xx + xp + 3, yy - 12)
+                g3.DrawString("3", fonttype2, Brushes.Black, xx + xp + 3, yy - 12)
                 xp = xp + 12
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "~" Then
@@ -807,7 +812,7 @@ Public MustInherit Class InsatuBase
                         sh = 0
                         For k = 0 To mport1.Length - 1
                             If mport1.Substring(k, 1) = "√" Then
-                                g3.DrawString("√", fonttype1, Brushes.Black, n, yy - 12)
+                                g3.DrawString("√", fonttype1, Brushes.Black, n + ofs, yy - 12)
                                 k2 = n + 15 + 5
                                 n = n + 15 + 2
                                 n2 = 6
@@ -830,6 +835,7 @@ Public MustInherit Class InsatuBase
                                 If mport1.Substring(k, 1) = "+" Or mport1.Substring(k, 1) = "-" Then sh = n + 5 - 14
                             End If
                         Next
+                        If n2 = 6 Then g3.DrawLine(pen1b, k2 + ofs, yy - 11, If(sh > 0, sh, n + 5) + ofs, yy - 11)
                         For k = 0 To mport2.Length - 1
                             If mport2.Substring(k, 1) >= "a" And mport2.Substring(k, 1) <= "z" Then
                                 g3.DrawString(mport2.Substring(k, 1), fonttype3, Brushes.Black, xx + xp + 5 + 15 * k, 23 + yy - 12 - 5 + 2)
@@ -922,6 +928,8 @@ Public MustInherit Class InsatuBase
             End If
             st = st.Remove(0, 1)
         Next
+        g6.Dispose()
+        img6.Dispose()
     End Sub
 
     ''' <summary>
@@ -1212,6 +1220,8 @@ Public MustInherit Class InsatuBase
             End If
             st = st.Remove(0, 1)
         Next
+        g6.Dispose()
+        img6.Dispose()
         Return intx
     End Function
 

@@ -43,6 +43,14 @@ Public Class Form11Tests
         Insatu(f, f.Button14, Function() Forms.Form17)
         Kyohi(f.TextBox4, f.Button13, Function() Forms.Form16, "11")
         Kyohi(f.TextBox5, f.Button14, Function() Forms.Form17, "0")
+        Kyohi(f.TextBox6, f.Button14, Function() Forms.Form17, "3.5")
+    End Sub
+
+    <Fact>
+    Public Sub RootBarOfAShortNumeratorStopsAtTheSign()
+        Dim f = Hiraku()
+        f.Button1.PerformClick()
+        Assert.Equal({True, False}, Ne(AddressOf f.Gyou2, f.PictureBox1.Image, 100))
     End Sub
 
     <Fact>

@@ -32,6 +32,34 @@ Public Class Form31Tests
         Insatu(f, f.Button14, Function() Forms.Form37)
         Kyohi(f.TextBox8, f.Button13, Function() Forms.Form36, "11")
         Kyohi(f.TextBox3, f.Button14, Function() Forms.Form37, "0")
+        Kyohi(f.TextBox5, f.Button13, Function() Forms.Form36, "12345678901")
+    End Sub
+
+    <Fact>
+    Public Sub WorkingStepsKeepTheAnswersSign()
+        Dim f = Hiraku()
+        For kai = 1 To 30
+            ' Set 9's problems 1 to 3 divide by a whole number: the working's fraction has the
+            ' answer's sign.
+            f.Button9.PerformClick()
+            For i = 1 To 3
+                If f.stkota(i + 10) <> "" Then Assert.Equal(f.mkota(i).StartsWith("-"), f.stkota(i).Contains("-"))
+            Next
+        Next
+        ' Set 6's problem 7 divides by a bracket, then multiplies with the answer's sign; a whole
+        ' answer, where that sign went astray, comes in about one set in forty.
+        For kai = 1 To 400
+            f.Button6.PerformClick()
+            If f.stkota(27) <> "" Then Assert.Equal(f.mkota(7).StartsWith("-"), f.stkota(17).Contains("=-"))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub RootBarOfAShortNumeratorCoversTheRootAlone()
+        Dim f = Hiraku()
+        f.Button1.PerformClick()
+        Assert.Equal({True, False}, Ne(AddressOf f.Gyou2, f.PictureBox1.Image, 100))
+        Assert.Equal({True, False}, Ne(AddressOf f.Gyou23, Img3(f), 10))
     End Sub
 
     <Fact>

@@ -1,4 +1,5 @@
 Imports _1年小テスト.My.MyProject
+Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Form51 (文字式の計算) end to end: its sets, sheets and example page.
@@ -19,6 +20,31 @@ Public Class Form51Tests
         Assert.Equal(1, f.miti(1))
         MondaiNomi(f.PictureBox1, f.Button15, f.RadioButton6, f.RadioButton5, f.Button12)
         Kopi(f.PictureBox1)
+    End Sub
+
+    <Fact>
+    Public Sub SetSevensFirstStepAddsTheProblemsWholeCoefficients()
+        Dim f = Hiraku()
+        For kai = 1 To 20
+            f.Button7.PerformClick()
+            For n = 1 To 10
+                Dim st As String = f.stkota(n)
+                If Not st.StartsWith("(") Then Continue For
+                ' "(a+c)x..." stands for a problem "ax...+cx...": its letters follow the bracket.
+                Dim moji As String = Regex.Match(st, "\)([^+\-]*)").Groups(1).Value
+                Dim bu() As String = f.monst(n).Split({moji}, StringSplitOptions.None)
+                Dim keisu = Function(s As String) If(s = "" Or s = "+", 1, If(s = "-", -1, CInt(s)))
+                Assert.Equal(keisu(bu(0)) + keisu(Regex.Match(bu(1), "[+-]\d*$").Value), CInt(Atai(st.Substring(1, st.IndexOf(")") - 1))))
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub RootBarOfAShortNumeratorCoversTheRootAlone()
+        Dim f = Hiraku()
+        f.Button1.PerformClick()
+        Assert.Equal({True, False}, Ne(AddressOf f.Gyou2, f.PictureBox1.Image, 100))
+        Assert.Equal({True, False}, Ne(AddressOf f.Gyou23, Img3(f), 10))
     End Sub
 
     <Fact>

@@ -42,6 +42,13 @@ Public Class Form61Tests
 
 
     <Fact>
+    Public Sub Gyou23DrawsRaisedAndItalicMarkupOnItsOwnPicture()
+        Dim f = Hiraku()
+        f.Gyou23(850, 10, "xÒ$ab$", 30)
+        Assert.True(Sumi(Img3(f), New Rectangle(865, 0, 100, 60)) > 0)
+    End Sub
+
+    <Fact>
     Public Sub TenProblemSheetHasEveryProblemAndItsAnswer()
         Dim f = Hiraku()
         f.Button7.PerformClick()

@@ -23,6 +23,25 @@ Public Class Form71Tests
     End Sub
 
     <Fact>
+    Public Sub FirstSetsLeftSideHasASignedConstant()
+        Dim f = Hiraku()
+        ' A left constant of 0 came in about one set in thirteen.
+        For kai = 1 To 200
+            f.Button1.PerformClick()
+            For j = 1 To 10
+                Assert.Matches("^-?\d*[abxy][+-]\d+=", f.monst(j))
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub RootBarOfAShortNumeratorCoversTheRootAlone()
+        Dim f = Hiraku()
+        f.Button1.PerformClick()
+        Assert.Equal({True, False}, Ne(AddressOf f.Gyou2, f.PictureBox1.Image, 100))
+    End Sub
+
+    <Fact>
     Public Sub PrintButtonsOpenTheirSheetsWithAlignedWorking()
         Dim f = Hiraku()
         f.Button6.PerformClick()

@@ -91,6 +91,23 @@ Public Module Shigoto
     End Function
 
     ''' <summary>
+    ''' Draws √2+1 over 12345, a fraction whose shorter numerator holds a root and then a sign, with
+    ''' the renderer gyou at (700, y) on img; returns whether the root's bar stands over the 2 and
+    ''' over the 1.
+    ''' </summary>
+    Public Function Ne(ByVal gyou As Action(Of Integer, Integer, String, Integer), ByVal img As Image, ByVal y As Integer) As Boolean()
+        gyou(700, y, "#√2+1/12345#", 30)
+        Return {Sumi(img, New Rectangle(733, y, 10, 3)) > 0, Sumi(img, New Rectangle(761, y, 10, 3)) > 0}
+    End Function
+
+    ''' <summary>
+    ''' The picture that a quiz form's Gyou23 draws on.
+    ''' </summary>
+    Public Function Img3(ByVal f As Form) As Image
+        Return CType(f.GetType().GetField("img3", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Image)
+    End Function
+
+    ''' <summary>
     ''' The value of a problem made of integers, brackets, +, -, × and ÷.
     ''' </summary>
     Public Function Atai(ByVal siki As String) As Double
