@@ -8,7 +8,9 @@ export DEBIAN_FRONTEND=noninteractive
 dpkg -s $pakete >/dev/null 2>&1 || { apt-get update -qq && apt-get install -y -qq $pakete >/dev/null; }
 
 # The printer: CUPS with Debian's PDF printer as the default queue; pages land in ~/PDF.
-pgrep -x cupsd >/dev/null || cupsd
+# A cupsd left from before may still be stopping and then refuses lpadmin: end it, and start this run's own.
+while pkill -x -r R,S,D cupsd; do sleep 0.5; done
+cupsd
 until lpstat -r >/dev/null 2>&1; do sleep 0.5; done
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E 2>/dev/null
 lpadmin -d PDF
