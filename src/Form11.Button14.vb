@@ -1,6 +1,4 @@
 Partial Public Class Form11
-    Inherits System.Windows.Forms.Form
-
     Private Sub Button14_Click(sender As Object, e As EventArgs) Handles Button14.Click
         Dim n As Integer
         ' An empty box is skipped. The first box out of range stops the handler before anything is

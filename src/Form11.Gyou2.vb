@@ -1,6 +1,4 @@
 Partial Public Class Form11
-    Inherits Form
-
     ''' <summary>
     ''' Draws st starting at xx, yy onto g, using the fonts and pen1b held in fields. These must be
     ''' assigned before the call. su is the row width used for wrapping.

@@ -1,6 +1,4 @@
 Partial Public Class Form11
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Draws one quiz line starting at (xx, yy) and wraps it about su full-width characters wide. a
     ''' is the pen offset in pixels and b counts half-width units; markers in st select the special

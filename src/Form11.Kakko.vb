@@ -1,6 +1,4 @@
 Partial Public Class Form11
-    Inherits System.Windows.Forms.Form
-
     Public Shared Function LenB(ByVal stTarget As String) As Integer
         ' Counts Shift_JIS bytes, so a full-width character counts as 2 and ASCII as 1. For
         ' example, "1年" gives 3 while its Length is 2.

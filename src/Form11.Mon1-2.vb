@@ -1,6 +1,4 @@
 Partial Public Class Form11
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Button12 is visible only while RadioButton6 is checked. Each sheet re-runs this so
     ''' visibility follows the current choice.

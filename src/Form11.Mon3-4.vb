@@ -1,6 +1,4 @@
 Partial Public Class Form11
-    Inherits System.Windows.Forms.Form
-
     '足し算と引き算
     Sub Mon3()
 

@@ -1,6 +1,4 @@
 Partial Public Class Form11
-    Inherits System.Windows.Forms.Form
-
     Public Sub Mon5()
         syoki()
         miti(1) = 1

@@ -1,7 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class Form11
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Field initializers run before InitializeComponent, so every bitmap and its Graphics exist
     ''' before any control is created. Each Graphics draws only into the bitmap it was made from, so

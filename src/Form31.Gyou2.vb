@@ -1,6 +1,4 @@
 Partial Public Class Form31
-    Inherits Form
-
     '標準フォント
 
     ''' <summary>

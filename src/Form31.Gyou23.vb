@@ -1,6 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
-
     Sub Gyou23(xx As Integer, yy As Integer, st As String, su As Integer)
         'su 1行最大文字数
         Dim bmp As New Bitmap(50, 100)

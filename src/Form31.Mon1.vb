@@ -1,6 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Runs at the start of every Mon1, so Button12's visibility follows RadioButton6 for each new
     ''' set.

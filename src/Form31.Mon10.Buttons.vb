@@ -1,6 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Builds and draws one set of ten problems. Problems 1–2 are integer × bracket, 3–4 bracket ×
     ''' integer, 5–6 bracket × fraction, 7–8 fraction × bracket, 9 fraction bracket × integer, and

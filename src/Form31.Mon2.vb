@@ -1,5 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
     '乗法の混じった計算
 
     Sub Mon2()

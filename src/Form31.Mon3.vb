@@ -1,6 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
-
 
     ''' <summary>
     ''' Builds ten problems into monst(1) to monst(10) with their answers in mkota, then draws the

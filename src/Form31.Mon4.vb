@@ -1,6 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
-
 #Region "四則混合"
     '四則混合
     Public Sub mon4()

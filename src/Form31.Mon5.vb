@@ -1,6 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
-
     Public Sub Mon5()
         Dim a, b, c, d, e, f, h, k, j, kk As Integer
         Dim ax, bx, cx, dx, ex, fx, gx, kx As String

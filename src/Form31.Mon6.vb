@@ -1,8 +1,5 @@
 Option Strict Off
-Imports System
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Fills monst(1) to monst(10) with the problems and mkota with their answers. It also stores
     ''' up to three working lines per problem in stkota(n), stkota(n + 10) and stkota(n + 20), then

@@ -1,6 +1,4 @@
 Partial Public Class Form31
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Builds ten questions, one fixed form for each number, and draws them onto img. It fills
     ''' monst, mkota and stkota for indexes 1..10. Every form gives a whole-number answer except

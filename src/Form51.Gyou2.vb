@@ -1,6 +1,4 @@
 Partial Public Class Form51
-    Inherits System.Windows.Forms.Form
-
     ''**********************************
     ''選択１
     Public Sub Gyou2(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)

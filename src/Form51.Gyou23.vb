@@ -1,6 +1,4 @@
 Partial Public Class Form51
-    Inherits Form
-
     ''' <summary>
     ''' Draws st from (xx, yy), reading marker characters branch by branch, and wraps as set by su.
     ''' g3, fnt, fnti, fntcc, fntt and pen1b must be assigned before the call, and st must not be

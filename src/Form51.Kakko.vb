@@ -1,6 +1,4 @@
 Partial Public Class Form51
-    Inherits System.Windows.Forms.Form
-
     Public Shared Function LenB(ByVal stTarget As String) As Integer
         ' Counts Shift_JIS bytes, not characters: full-width kana and kanji take 2 bytes and ASCII
         ' takes 1, so "あa" gives 3.

@@ -1,6 +1,4 @@
 Partial Public Class Form51
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Every sheet builder calls this first, so Button12 is visible only while RadioButton6 is
     ''' checked.

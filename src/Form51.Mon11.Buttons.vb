@@ -1,6 +1,4 @@
 Partial Public Class Form51
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Builds ten problems of the form p(Ax+C)+q(Bx+D), where p and q are reduced fractions with
     ''' numerators ±1..6 and denominators 1..6. Each problem has a worked solution, and the sheet is

@@ -1,7 +1,5 @@
 Option Strict On
 Partial Public Class Form51
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Builds ten sums of two like terms whose coefficients are reduced fractions, such as
     ''' #3/2#x-#1/3#x = #7/6#x. It fills the arrays and then draws the sheet.

@@ -1,6 +1,4 @@
 Partial Public Class Form51
-    Inherits System.Windows.Forms.Form
-
     Public Sub Mon9()
         syoki()
         miti(1) = 1

@@ -1,6 +1,4 @@
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Draws st starting at (xx, yy) on g, using the class fonts and pen1b, which must already be
     ''' set. A line wraps once zzyy reaches su*2 half-width units or zxx passes 27*su px. For

@@ -1,6 +1,4 @@
 Partial Public Class Form71
-    Inherits Form
-
     ''' <summary>
     ''' Draws st starting at (xx, yy + 12), reading one marker or character per pass and moving down
     ''' 40 px whenever su is reached. g3, the fonts and pen1b must already be set; the output goes

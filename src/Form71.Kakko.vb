@@ -1,8 +1,4 @@
-Imports System.Drawing.Text
-Imports System.Drawing.Drawing2D
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
-
 #Region "関数定義"
     ''' <summary>
     ''' Counts bytes as Shift_JIS, so full-width Japanese characters count 2 and ASCII counts 1; for

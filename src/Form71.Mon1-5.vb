@@ -1,6 +1,4 @@
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
-
     ''' <summary>
     ''' Button12 is shown only while RadioButton6 is checked.
     ''' </summary>

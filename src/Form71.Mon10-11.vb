@@ -1,6 +1,4 @@
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
-
     '次の方程式を解きなさい。
     Public Sub Mon10()
         ' Builds ten problems of the form (a/f)x + (b/h)(cx + d) = e. Each pass of the outer loop

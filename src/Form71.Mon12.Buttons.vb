@@ -1,6 +1,4 @@
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
-
 
     ''' <summary>
     ''' Builds ten new proportion problems on every call. Problem text goes to monst(1..10) and

@@ -1,6 +1,4 @@
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
-
     'ピクチャーボックスに出力するもの
 
     'その他定義するもの

@@ -1,8 +1,5 @@
-Imports System.Drawing.Imaging
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class Form71
-    Inherits System.Windows.Forms.Form
-
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer
 
