@@ -7,9 +7,9 @@ Partial Public Class Form11
         Dim set1, set2, siz, ptr1a, lf1, lf2, i, j, k, ptr1, ptr2, ptr3, ptr4, ptr5, ptr6, ptr7, outadd As Integer
         Dim wk1, wk2, wk4, wk5, wk6 As String
         If st = "" Then Exit Sub
-        Dim bmp2 As New Bitmap(50, 100)
-        Dim g1 As Graphics = Graphics.FromImage(bmp2)
-        Dim fls1 As Boolean = False
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        Dim ver As Boolean = False
         siz = 40
         ' The first row's baseline is 12 px below yy, leaving room for numerators and exponents
         ' drawn above it. Later rows are siz = 40 px apart.
@@ -22,11 +22,11 @@ Partial Public Class Form11
         ' spaces, so st never runs out before the last pass. Those spaces are then drawn as blanks
         ' at the end.
         For n = 1 To st.Length
-            ' "Þ" and "Ý" only switch fls1 and draw nothing. They still count as one pass.
+            ' "Þ" and "Ý" only switch ver and draw nothing. They still count as one pass.
             If Microsoft.VisualBasic.Left(st, 1) = "Þ" Then
-                fls1 = True
+                ver = True
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ý" Then
-                fls1 = False
+                ver = False
             ElseIf Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, n) < "{" Then
                 ' Lowercase letters use fntcc, raised 4 px. "m" and "w" take 22 px and the others
                 ' take 15.
@@ -78,25 +78,25 @@ Partial Public Class Form11
                 g1.DrawString("(", fnt, Brushes.Black, -7, 0)
                 ' The 50x100 glyph is drawn at 50x200, doubling its height, so the bracket spans
                 ' both lines of a fraction.
-                g.DrawImage(bmp2, xx + ptr1a + 5, yy - 12, 50, 200)
+                g.DrawImage(bmp1, xx + ptr1a + 5, yy - 12, 50, 200)
                 ptr1a = ptr1a + 11
                 ptr1 = ptr1 + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ì" Then
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString(")", fnt, Brushes.Black, -4, 0)
-                g.DrawImage(bmp2, xx + ptr1a + 3, yy - 12, 50, 200)
+                g.DrawImage(bmp1, xx + ptr1a + 3, yy - 12, 50, 200)
                 ptr1a = ptr1a + 14 - 5 + 3
                 ptr1 = ptr1 + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ú" Then
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("{", fnt, Brushes.Black, -7, 0)
-                g.DrawImage(bmp2, xx + ptr1a + 5, yy - 12, 50, 200)
+                g.DrawImage(bmp1, xx + ptr1a + 5, yy - 12, 50, 200)
                 ptr1a = ptr1a + 11
                 ptr1 = ptr1 + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ù" Then
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("}", fnt, Brushes.Black, -4, 0)
-                g.DrawImage(bmp2, xx + ptr1a + 3, yy - 12, 50, 200)
+                g.DrawImage(bmp1, xx + ptr1a + 3, yy - 12, 50, 200)
                 ptr1a = ptr1a + 14 - 5 + 3
                 ptr1 = ptr1 + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "&" Then
@@ -267,17 +267,17 @@ Partial Public Class Form11
                             g.DrawString("2", fntt, Brushes.Black, xx + ptr1a + 5 + (15 * i), 23 + yy - 12 + 2)
                         ElseIf wk2.Substring(i, 1) = "ß" Then
                             g.DrawString("√", fnt, Brushes.Black, xx + ptr1a + 5 + (15 * i), 23 + yy - 8)
-                            ' fls1 stays set after a root in the denominator, so later denominator
+                            ' ver stays set after a root in the denominator, so later denominator
                             ' digits, even in later fractions, are drawn 4 px lower. Only "Ý"
                             ' clears it.
-                            fls1 = True
+                            ver = True
                             g.DrawLine(pen1b, xx + ptr1a + 15 + 15 * (i + 1), 25 + yy - 9, xx + ptr1a + 15 + 15 * (i + 1) + 10, 25 + yy - 9)
                         ElseIf wk2.Substring(i, 1) = "á" Then
                             g.DrawString("√", fnt, Brushes.Black, xx + ptr1a + 5 + (15 * i), 23 + yy - 8)
-                            fls1 = True
+                            ver = True
                             g.DrawLine(pen1b, xx + ptr1a + 15 + 15 * (i + 1), 25 + yy - 9, xx + ptr1a + 15 + 15 * (i + 1) + 25, 25 + yy - 9)
                         Else
-                            If fls1 = False Then
+                            If ver = False Then
                                 g.DrawString(wk2.Substring(i, 1), fnt, Brushes.Black, xx + ptr1a + 5 + (15 * i), 23 + yy - 12)
                                 g.DrawString(wk2.Substring(i, 1), fnt, Brushes.Black, xx + ptr1a + 5 + (15 * i), 23 + yy - 12)
                             Else
@@ -341,14 +341,14 @@ Partial Public Class Form11
                             g.DrawString("2", fntt, Brushes.Black, xx + ptr1a + 5 + lf1 + ptr5 + (15 * i), 23 + yy - 12 + 2)
                         ElseIf wk2.Substring(i, 1) = "ß" Then
                             g.DrawString("√", fnt, Brushes.Black, xx + ptr1a + 5 + lf1 + ptr5 + (15 * i), 23 + yy - 8)
-                            fls1 = True
+                            ver = True
                             g.DrawLine(pen1b, xx + ptr1a + 15 + lf1 + ptr5 + 15 * (i + 1), 25 + yy - 9, xx + ptr1a + 15 + lf1 + ptr5 + 15 * (i + 1) + 10, 25 + yy - 9)
                         ElseIf wk2.Substring(i, 1) = "á" Then
                             g.DrawString("√", fnt, Brushes.Black, xx + ptr1a + 5 + lf1 + ptr5 + (15 * i), 23 + yy - 8)
-                            fls1 = True
+                            ver = True
                             g.DrawLine(pen1b, xx + ptr1a + 15 + lf1 + ptr5 + 15 * (i + 1), 25 + yy - 9, xx + ptr1a + 15 + lf1 + ptr5 + 15 * (i + 1) + 25, 25 + yy - 9)
                         Else
-                            If fls1 = False Then
+                            If ver = False Then
                                 g.DrawString(wk2.Substring(i, 1), fnt, Brushes.Black, xx + ptr1a + 5 + lf1 + ptr5 + (15 * i), 23 + yy - 12)
                             Else
                                 g.DrawString(wk2.Substring(i, 1), fnt, Brushes.Black, xx + ptr1a + 5 + lf1 + ptr5 + (15 * i), 23 + yy - 8)
@@ -396,7 +396,7 @@ Partial Public Class Form11
             st = st.Remove(0, 1)
         Next
         g1.Dispose()
-        bmp2.Dispose()
+        bmp1.Dispose()
     End Sub
 
 End Class

@@ -11,15 +11,15 @@ Partial Public Class Form11
         Dim mo1 As Integer = 0
         ' Scratch image for brackets. It is drawn into a 50x200 target, so each bracket is
         ' stretched to twice its height and can reach past a fraction.
-        Dim CanvasBMP As New Bitmap(50, 100)
-        Dim g2 As Graphics = Graphics.FromImage(CanvasBMP)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
         '行の高さ
         c = 40
         yy = 12 + yy
         a = 0
         b = 0
-        Dim htuki As Boolean
+        Dim ver As Boolean
         ' The loop bound is read once at the start, and every pass removes one character at the
         ' bottom. Any branch that takes a whole run pads st with spaces so it never runs short;
         ' the extra passes just draw blanks.
@@ -28,9 +28,9 @@ Partial Public Class Form11
             If Strings.Left(st, 1) = "Þ" Then
                 ' Þ and Ý only switch the lowered denominator layout on and off; they draw nothing
                 ' and do not move the pen.
-                htuki = True
+                ver = True
             ElseIf Strings.Left(st, 1) = "Ý" Then
-                htuki = False
+                ver = False
             Else
                 '半角
                 If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) < "{" Then
@@ -81,29 +81,29 @@ Partial Public Class Form11
                     ElseIf Strings.Left(st, 1) = "Í" Then
                         ' The scratch bitmap is reused, so it is cleared to white before each
                         ' bracket is drawn.
-                        g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                        g2.DrawString("(", fnt, Brushes.Black, -7, 0)
-                        g3.DrawImage(CanvasBMP, xx + a + 5, yy - 12, 50, 200)
+                        g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                        g1.DrawString("(", fnt, Brushes.Black, -7, 0)
+                        g3.DrawImage(bmp1, xx + a + 5, yy - 12, 50, 200)
 
 
                         a = a + 11
                         b = b + 1
                     ElseIf Strings.Left(st, 1) = "Ì" Then
-                        g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                        g2.DrawString(")", fnt, Brushes.Black, -4, 0)
-                        g3.DrawImage(CanvasBMP, xx + a + 3, yy - 12, 50, 200)
+                        g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                        g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                        g3.DrawImage(bmp1, xx + a + 3, yy - 12, 50, 200)
                         a = a + 14 - 5 + 3
                         b = b + 1
                     ElseIf Strings.Left(st, 1) = "Ú" Then
-                        g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                        g2.DrawString("{", fnt, Brushes.Black, -7, 0)
-                        g3.DrawImage(CanvasBMP, xx + a + 5, yy - 12, 50, 200)
+                        g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                        g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                        g3.DrawImage(bmp1, xx + a + 5, yy - 12, 50, 200)
                         a = a + 11
                         b = b + 1
                     ElseIf Strings.Left(st, 1) = "Ù" Then
-                        g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                        g2.DrawString("}", fnt, Brushes.Black, -4, 0)
-                        g3.DrawImage(CanvasBMP, xx + a + 3, yy - 12, 50, 200)
+                        g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                        g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                        g3.DrawImage(bmp1, xx + a + 3, yy - 12, 50, 200)
                         a = a + 14 - 5 + 3
                         b = b + 1
                     ElseIf Strings.Left(st, 1) = "&" Then
@@ -274,13 +274,13 @@ Partial Public Class Form11
                                     g3.DrawString("2", fntt, Brushes.Black, xx + a + 5 + 15 * k, 23 + yy - 12 + 2)
                                 ElseIf s2.Substring(k, 1) = "ß" Then 'mojinasi
                                     g3.DrawString("√", fnt, Brushes.Black, xx + a + 5 + 15 * k, 23 + yy - 8)
-                                    htuki = True
+                                    ver = True
                                     g3.DrawLine(pen1b, xx + a + 15 + 15 * (k + 1), 25 + yy - 9, xx + a + 15 + 15 * (k + 1) + 10, 25 + yy - 9)
                                 ElseIf s2.Substring(k, 1) = "á" Then 'mojinasi
                                     g3.DrawString("√", fnt, Brushes.Black, xx + a + 5 + 15 * k, 23 + yy - 8)
-                                    htuki = True
+                                    ver = True
                                     g3.DrawLine(pen1b, xx + a + 15 + 15 * (k + 1), 25 + yy - 9, xx + a + 15 + 15 * (k + 1) + 25, 25 + yy - 9)
-                                ElseIf htuki = False Then
+                                ElseIf ver = False Then
                                     g3.DrawString(s2.Substring(k, 1), fnt, Brushes.Black, xx + a + 5 + 15 * k, 23 + yy - 12)
                                     g3.DrawString(s2.Substring(k, 1), fnt, Brushes.Black, xx + a + 5 + 15 * k, 23 + yy - 12)
                                 Else
@@ -347,15 +347,15 @@ Partial Public Class Form11
                                     g3.DrawString("2", fntt, Brushes.Black, xx + a + 5 + ff + ye + 15 * k, 23 + yy - 12 + 2)
                                 ElseIf s2.Substring(k, 1) = "ß" Then 'mojinasi
                                     g3.DrawString("√", fnt, Brushes.Black, xx + a + 5 + ff + ye + 15 * k, 23 + yy - 8)
-                                    htuki = True
+                                    ver = True
                                     g3.DrawLine(pen1b, xx + a + 15 + ff + ye + 15 * (k + 1), 25 + yy - 9, xx + a + 15 + ff + ye + 15 * (k + 1) + 10, 25 + yy - 9)
                                 ElseIf s2.Substring(k, 1) = "á" Then 'mojinasi
                                     g3.DrawString("√", fnt, Brushes.Black, xx + a + 5 + ff + ye + 15 * k, 23 + yy - 8)
-                                    htuki = True
+                                    ver = True
                                     g3.DrawLine(pen1b, xx + a + 15 + ff + ye + 15 * (k + 1), 25 + yy - 9, xx + a + 15 + ff + ye + 15 * (k + 1) + 25, 25 + yy - 9)
 
                                 Else
-                                    If htuki = False Then
+                                    If ver = False Then
                                         g3.DrawString(s2.Substring(k, 1), fnt, Brushes.Black, xx + a + 5 + ff + ye + 15 * k, 23 + yy - 12)
                                     Else
                                         g3.DrawString(s2.Substring(k, 1), fnt, Brushes.Black, xx + a + 5 + ff + ye + 15 * k, 23 + yy - 8)
@@ -408,8 +408,8 @@ Partial Public Class Form11
             st = st.Remove(0, 1)
         Next
 
-        g2.Dispose()
-        CanvasBMP.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
     ''' <summary>
     ''' Least common multiple, found as the product divided by the greatest common divisor. Example:

@@ -13,10 +13,10 @@ Partial Public Class Form31
         If st = "" Then
             Exit Sub
         End If
-        Dim b As New Bitmap(50, 100)
-        Dim g3 As Graphics = Graphics.FromImage(b)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
-        Dim flgAli As Boolean = False
+        Dim ver As Boolean = False
 
         yh = 40
         ' After this shift, numerators and powers drawn at yy - 12 land on the caller's yy.
@@ -29,12 +29,12 @@ Partial Public Class Form31
         ' the bottom never runs on an empty string. The padding spaces are drawn as ordinary
         ' characters once the real text runs out.
         For x = 1 To st.Length
-            ' Þ and Ý set and clear flgAli. Here flgAli only changes the vertical offset of
+            ' Þ and Ý set and clear ver. Here ver only changes the vertical offset of
             ' fraction denominators.
             If Strings.Left(st, 1) = "Þ" Then       '右詰(開始)
-                flgAli = True
+                ver = True
             ElseIf Strings.Left(st, 1) = "Ý" Then   '右詰(終了)
-                flgAli = False
+                ver = False
             ElseIf Strings.Left(st, 1) >= "a" And Strings.Left(st, x) < "{" Then    '英小文字
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + xw, yy - 6 + 2)
                 ' m and w are wider and advance 22 px, while other lowercase letters advance 15
@@ -77,32 +77,32 @@ Partial Public Class Form31
                 xw = xw + 12
                 yw = yw + 1
             ElseIf Strings.Left(st, 1) = "Í" Then       '（
-                g3.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g3.DrawString("(", fnt, Brushes.Black, -7, 0)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("(", fnt, Brushes.Black, -7, 0)
                 ' The bitmap is reused for every bracket, so it is filled white first. Drawing its
                 ' 50x100 image into 50x200 doubles the height, so the bracket can span a stacked
                 ' fraction.
-                g.DrawImage(b, xx + xw + 5, yy - 12, 50, 200)
+                g.DrawImage(bmp1, xx + xw + 5, yy - 12, 50, 200)
 
                 xw = xw + 11
                 yw = yw + 1
             ElseIf Strings.Left(st, 1) = "Ì" Then       '）
-                g3.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g3.DrawString(")", fnt, Brushes.Black, -4, 0)
-                g.DrawImage(b, xx + xw + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                g.DrawImage(bmp1, xx + xw + 3, yy - 12, 50, 200)
                 xw = xw + 14 - 5 + 3
                 yw = yw + 1
             ElseIf Strings.Left(st, 1) = "Ú" Then       '｛
-                g3.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g3.DrawString("{", fnt, Brushes.Black, -7, 0)
-                g.DrawImage(b, xx + xw + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                g.DrawImage(bmp1, xx + xw + 5, yy - 12, 50, 200)
 
                 xw = xw + 11
                 yw = yw + 1
             ElseIf Strings.Left(st, 1) = "Ù" Then       '｝
-                g3.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g3.DrawString("}", fnt, Brushes.Black, -4, 0)
-                g.DrawImage(b, xx + xw + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                g.DrawImage(bmp1, xx + xw + 3, yy - 12, 50, 200)
                 xw = xw + 14 - 5 + 3
                 yw = yw + 1
             ElseIf Strings.Left(st, 1) = "&" Then       'ルート
@@ -281,17 +281,17 @@ Partial Public Class Form31
                                 g.DrawString("2", fntt, Brushes.Black, xx + xw + 5 + 15 * y, yy + 18 + 5 - 12 + 2)
                             ElseIf ruiB.Substring(y, 1) = "ß" Then
                                 g.DrawString("√", fnt, Brushes.Black, xx + xw + 5 + 15 * y, yy + 18 + 5 - 8)
-                                ' flgAli stays True for the rest of the line. Later denominator
+                                ' ver stays True for the rest of the line. Later denominator
                                 ' characters are then drawn 4 px lower, at yy + 15 instead of yy +
                                 ' 11.
-                                flgAli = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + xw + 15 + 15 * (y + 1), yy + 18 + 7 - 9, xx + xw + 15 + 15 * (y + 1) + 10, yy + 18 + 7 - 9)
                             ElseIf ruiB.Substring(y, 1) = "á" Then
                                 g.DrawString("√", fnt, Brushes.Black, xx + xw + 5 + 15 * y, yy + 18 + 5 - 8)
-                                flgAli = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + xw + 15 + 15 * (y + 1), yy + 18 + 7 - 9, xx + xw + 15 + 15 * (y + 1) + 25, yy + 18 + 7 - 9)
                             Else
-                                If flgAli = False Then
+                                If ver = False Then
                                     g.DrawString(ruiB.Substring(y, 1), fnt, Brushes.Black, xx + xw + 5 + 15 * y, yy + 18 + 5 - 12)
                                     g.DrawString(ruiB.Substring(y, 1), fnt, Brushes.Black, xx + xw + 5 + 15 * y, yy + 18 + 5 - 12)
                                 Else
@@ -369,14 +369,14 @@ Partial Public Class Form31
                                 g.DrawString("2", fntt, Brushes.Black, xx + xw + 5 + ofs + ir + 15 * y, yy + 18 + 5 - 12 + 2)
                             ElseIf ruiB.Substring(y, 1) = "ß" Then
                                 g.DrawString("√", fnt, Brushes.Black, xx + xw + 5 + ofs + ir + 15 * y, yy + 18 + 5 - 8)
-                                flgAli = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + xw + 15 + ofs + ir + 15 * (y + 1), yy + 18 + 7 - 9, xx + xw + 15 + ofs + ir + 15 * (y + 1) + 10, yy + 18 + 7 - 9)
                             ElseIf ruiB.Substring(y, 1) = "á" Then
                                 g.DrawString("√", fnt, Brushes.Black, xx + xw + 5 + ofs + ir + 15 * y, yy + 18 + 5 - 8)
-                                flgAli = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + xw + 15 + ofs + ir + 15 * (y + 1), yy + 18 + 7 - 9, xx + xw + 15 + ofs + ir + 15 * (y + 1) + 25, yy + 18 + 7 - 9)
                             Else
-                                If flgAli = False Then
+                                If ver = False Then
                                     g.DrawString(ruiB.Substring(y, 1), fnt, Brushes.Black, xx + xw + 5 + ofs + ir + 15 * y, yy + 18 + 5 - 12)
                                 Else
                                     g.DrawString(ruiB.Substring(y, 1), fnt, Brushes.Black, xx + xw + 5 + ofs + ir + 15 * y, yy + 18 + 5 - 8)
@@ -431,8 +431,8 @@ Partial Public Class Form31
             st = st.Remove(0, 1)
         Next
 
-        g3.Dispose()
-        b.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
 End Class

@@ -1,13 +1,13 @@
 Partial Public Class Form31
     Sub Gyou23(xx As Integer, yy As Integer, st As String, su As Integer)
         'su 1行最大文字数
-        Dim bmp As New Bitmap(50, 100)
-        Dim g4 As Graphics = Graphics.FromImage(bmp)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
         Dim xs As String
         Dim p, q, r, s As String
 
         Dim a, b, c, d, e, f, h, i, j, k, l, m, n, o As Integer
-        Dim daib As Boolean
+        Dim ver As Boolean
 
 
         ' c is the line pitch in pixels. a is the x offset within the current line, and b is the
@@ -23,13 +23,13 @@ Partial Public Class Form31
         ' pad st with spaces so that st.Remove(0, 1) never runs on an empty string before the last
         ' pass. The leftover passes draw the padding as blank characters.
         For x = 1 To st.Length
-            ' "Þ" and "Ý" draw nothing and move a by nothing. They only switch daib, which lowers
+            ' "Þ" and "Ý" draw nothing and move a by nothing. They only switch ver, which lowers
             ' the digits of later fraction denominators.
             If Strings.Left(st, 1) = "Þ" Then
-                daib = True
+                ver = True
             Else
                 If Strings.Left(st, 1) = "Ý" Then
-                    daib = False
+                    ver = False
                 Else
                     ' Lowercase a to z are drawn in fntcc, raised 4 px. "m" and "w" get a wider 22
                     ' px step.
@@ -94,31 +94,31 @@ Partial Public Class Form31
                                             ' already drawn there. Text drawn on this line
                                             ' afterwards lands on top of it.
                                             If Strings.Left(st, 1) = "Í" Then
-                                                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                g4.DrawString("(", fnt, Brushes.Black, -7, 0)
-                                                g3.DrawImage(bmp, xx + a + 5, yy - 12, 50, 200)
+                                                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                g1.DrawString("(", fnt, Brushes.Black, -7, 0)
+                                                g3.DrawImage(bmp1, xx + a + 5, yy - 12, 50, 200)
                                                 a = a + 11
                                                 b += 1
                                             Else
                                                 If Strings.Left(st, 1) = "Ì" Then
-                                                    g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                    g4.DrawString(")", fnt, Brushes.Black, -4, 0)
-                                                    g3.DrawImage(bmp, xx + a + 3, yy - 12, 50, 200)
+                                                    g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                    g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                                                    g3.DrawImage(bmp1, xx + a + 3, yy - 12, 50, 200)
                                                     ' The advance is 12 px, written as 14 - 5 + 3.
                                                     a = a + 14 - 5 + 3
                                                     b += 1
                                                 Else
                                                     If Strings.Left(st, 1) = "Ú" Then
-                                                        g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                        g4.DrawString("{", fnt, Brushes.Black, -7, 0)
-                                                        g3.DrawImage(bmp, xx + a + 5, yy - 12, 50, 200)
+                                                        g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                        g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                                                        g3.DrawImage(bmp1, xx + a + 5, yy - 12, 50, 200)
                                                         a = a + 11
                                                         b += 1
                                                     Else
                                                         If Strings.Left(st, 1) = "Ù" Then
-                                                            g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                            g4.DrawString("}", fnt, Brushes.Black, -4, 0)
-                                                            g3.DrawImage(bmp, xx + a + 3, yy - 12, 50, 200)
+                                                            g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                            g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                                                            g3.DrawImage(bmp1, xx + a + 3, yy - 12, 50, 200)
                                                             a = a + 14 - 5 + 3
                                                             b += 1
                                                         Else
@@ -346,26 +346,26 @@ Partial Public Class Form31
                                                                                                                     g3.DrawString("2", fntt, Brushes.Black, xx + a + 5 + 15 * y, 23 + yy - 12 + 2)
                                                                                                                 Else
                                                                                                                     ' ß draws a root with a 10 px overline and á one
-                                                                                                                    ' with a 25 px overline. Both leave daib True, so
+                                                                                                                    ' with a 25 px overline. Both leave ver True, so
                                                                                                                     ' the rest of this denominator, and later fractions,
                                                                                                                     ' are drawn 4 px lower until a "Ý" clears it.
                                                                                                                     If q.Substring(y, 1) = "ß" Then
 
                                                                                                                         g3.DrawString("√", fnt, Brushes.Black, xx + a + 5 + 15 * y, 23 + yy - 8)
-                                                                                                                        daib = True
+                                                                                                                        ver = True
                                                                                                                         g3.DrawLine(pen1b, xx + a + 15 + 15 * (y + 1), 25 + yy - 9, xx + a + 15 + 15 * (y + 1) + 10, 25 + yy - 9)
 
                                                                                                                     Else
                                                                                                                         If q.Substring(y, 1) = "á" Then
 
                                                                                                                             g3.DrawString("√", fnt, Brushes.Black, xx + a + 5 + 15 * y, 23 + yy - 8)
-                                                                                                                            daib = True
+                                                                                                                            ver = True
                                                                                                                             g3.DrawLine(pen1b, xx + a + 15 + 15 * (y + 1), 25 + yy - 9, xx + a + 15 + 15 * (y + 1) + 25, 25 + yy - 9)
 
                                                                                                                         Else
                                                                                                                             ' The same character is drawn twice at the same
                                                                                                                             ' position.
-                                                                                                                            If daib = False Then
+                                                                                                                            If ver = False Then
                                                                                                                                 g3.DrawString(q.Substring(y, 1), fnt, Brushes.Black, xx + a + 5 + 15 * y, 23 + yy - 12)
                                                                                                                                 g3.DrawString(q.Substring(y, 1), fnt, Brushes.Black, xx + a + 5 + 15 * y, 23 + yy - 12)
                                                                                                                             Else
@@ -454,18 +454,18 @@ Partial Public Class Form31
                                                                                                                     If q.Substring(y, 1) = "ß" Then
 
                                                                                                                         g3.DrawString("√", fnt, Brushes.Black, xx + a + 5 + f + n + 15 * y, 23 + yy - 8)
-                                                                                                                        daib = True
+                                                                                                                        ver = True
                                                                                                                         g3.DrawLine(pen1b, xx + a + 15 + f + n + 15 * (y + 1), 25 + yy - 9, xx + a + 15 + f + n + 15 * (y + 1) + 10, 25 + yy - 9)
 
                                                                                                                     Else
                                                                                                                         If q.Substring(y, 1) = "á" Then
 
                                                                                                                             g3.DrawString("√", fnt, Brushes.Black, xx + a + 5 + f + n + 15 * y, 23 + yy - 8)
-                                                                                                                            daib = True
+                                                                                                                            ver = True
                                                                                                                             g3.DrawLine(pen1b, xx + a + 15 + f + n + 15 * (y + 1), 25 + yy - 9, xx + a + 15 + f + n + 15 * (y + 1) + 25, 25 + yy - 9)
 
                                                                                                                         Else
-                                                                                                                            If daib = False Then
+                                                                                                                            If ver = False Then
                                                                                                                                 g3.DrawString(q.Substring(y, 1), fnt, Brushes.Black, xx + a + 5 + f + n + 15 * y, 23 + yy - 12)
                                                                                                                             Else
                                                                                                                                 g3.DrawString(q.Substring(y, 1), fnt, Brushes.Black, xx + a + 5 + f + n + 15 * y, 23 + yy - 8)
@@ -551,8 +551,8 @@ Partial Public Class Form31
             st = st.Remove(0, 1)
         Next
 
-        g4.Dispose()
-        bmp.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
     ''' <summary>

@@ -18,9 +18,9 @@ Partial Public Class Form51
         ' their height so they reach past a stacked fraction. Each bracket repaints the bitmap
         ' white first. The whole 50 x 200 white block is then copied onto g, covering anything
         ' already drawn in that area.
-        Dim api As Bitmap = New Bitmap(50, 100)    ''新しいBitmapオブジェクトを作成する
-        Dim apig As Graphics = Graphics.FromImage(api)   ''ImageオブジェクトのGraphicsオブジェクトを作成する
-        Dim over As Boolean = False
+        Dim bmp1 As Bitmap = New Bitmap(50, 100)    ''新しいBitmapオブジェクトを作成する
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)   ''ImageオブジェクトのGraphicsオブジェクトを作成する
+        Dim ver As Boolean = False
         changyou = 40   ''行間隔
         ' Text is drawn 12 px below the given yy. This keeps raised digits at yy - 12 and fraction
         ' top rows at or below the caller's yy.
@@ -34,13 +34,13 @@ Partial Public Class Form51
         ' still advance sx and sy.
         For i = 1 To st.Length
 
-            ' Þ and Ý only switch over, and over is read only when drawing the bottom row of a
+            ' Þ and Ý only switch ver, and ver is read only when drawing the bottom row of a
             ' fraction. They draw nothing and take no width.
             If Strings.Left(st, 1) = "Þ" Then
-                over = True
+                ver = True
             Else
                 If Strings.Left(st, 1) = "Ý" Then
-                    over = False
+                    ver = False
                 Else
                     ' Lowercase letters use fntcc, raised 4 px. They advance 15 px, or 22 px for m
                     ' and w.
@@ -96,32 +96,32 @@ Partial Public Class Form51
                                         Else
 
                                             If Strings.Left(st, 1) = "Í" Then
-                                                apig.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                apig.DrawString("(", fnt, Brushes.Black, -7, 0)
-                                                g.DrawImage(api, xx + sx + 5, yy - 12, 50, 200)
+                                                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                g1.DrawString("(", fnt, Brushes.Black, -7, 0)
+                                                g.DrawImage(bmp1, xx + sx + 5, yy - 12, 50, 200)
                                                 sx = sx + 11
                                                 sy = sy + 1
                                             Else
                                                 If Strings.Left(st, 1) = "Ì" Then
-                                                    apig.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                    apig.DrawString(")", fnt, Brushes.Black, -4, 0)
-                                                    g.DrawImage(api, xx + sx + 3, yy - 12, 50, 200)
+                                                    g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                    g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                                                    g.DrawImage(bmp1, xx + sx + 3, yy - 12, 50, 200)
                                                     ' Opening brackets advance 11 px, and closing ones
                                                     ' advance 14 - 5 + 3 = 12 px.
                                                     sx = sx + 14 - 5 + 3
                                                     sy = sy + 1
                                                 Else
                                                     If Strings.Left(st, 1) = "Ú" Then
-                                                        apig.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                        apig.DrawString("{", fnt, Brushes.Black, -7, 0)
-                                                        g.DrawImage(api, xx + sx + 5, yy - 12, 50, 200)
+                                                        g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                        g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                                                        g.DrawImage(bmp1, xx + sx + 5, yy - 12, 50, 200)
                                                         sx = sx + 11
                                                         sy = sy + 1
                                                     Else
                                                         If Strings.Left(st, 1) = "Ù" Then
-                                                            apig.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                            apig.DrawString("}", fnt, Brushes.Black, -4, 0)
-                                                            g.DrawImage(api, xx + sx + 3, yy - 12, 50, 200)
+                                                            g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                            g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                                                            g.DrawImage(bmp1, xx + sx + 3, yy - 12, 50, 200)
                                                             sx = sx + 14 - 5 + 3
                                                             sy = sy + 1
                                                         Else
@@ -350,19 +350,19 @@ Partial Public Class Form51
                                                                                                                     If sty.Substring(b, 1) = "ß" Then
                                                                                                                         g.DrawString("√", fnt, Brushes.Black, xx + sx + 5 + 15 * b, 23 + yy - 8)
                                                                                                                         ' ß and á draw a √ in the bottom row with a 10 or 25
-                                                                                                                        ' px bar. They also set over to True, which lowers
+                                                                                                                        ' px bar. They also set ver to True, which lowers
                                                                                                                         ' every later plain bottom character by 4 px for the
                                                                                                                         ' rest of this call, including later fractions,
                                                                                                                         ' until a "Ý" resets it.
-                                                                                                                        over = True
+                                                                                                                        ver = True
                                                                                                                         g.DrawLine(pen1b, xx + sx + 15 + 15 * (b + 1), 25 + yy - 9, xx + sx + 15 + 15 * (b + 1) + 10, 25 + yy - 9)
                                                                                                                     Else
                                                                                                                         If sty.Substring(b, 1) = "á" Then
                                                                                                                             g.DrawString("√", fnt, Brushes.Black, xx + sx + 5 + 15 * b, 23 + yy - 8)
-                                                                                                                            over = True
+                                                                                                                            ver = True
                                                                                                                             g.DrawLine(pen1b, xx + sx + 15 + 15 * (b + 1), 25 + yy - 9, xx + sx + 15 + 15 * (b + 1) + 25, 25 + yy - 9)
                                                                                                                         Else
-                                                                                                                            If over = False Then
+                                                                                                                            If ver = False Then
                                                                                                                                 g.DrawString(sty.Substring(b, 1), fnt, Brushes.Black, xx + sx + 5 + 15 * b, 23 + yy - 12)
                                                                                                                                 g.DrawString(sty.Substring(b, 1), fnt, Brushes.Black, xx + sx + 5 + 15 * b, 23 + yy - 12)
                                                                                                                             Else
@@ -451,15 +451,15 @@ Partial Public Class Form51
                                                                                                                 Else
                                                                                                                     If sty.Substring(b, 1) = "ß" Then
                                                                                                                         g.DrawString("√", fnt, Brushes.Black, xx + sx + 5 + stri + nn + 15 * b, 23 + yy - 8)
-                                                                                                                        over = True
+                                                                                                                        ver = True
                                                                                                                         g.DrawLine(pen1b, xx + sx + 15 + stri + nn + 15 * (b + 1), 25 + yy - 9, xx + sx + 15 + stri + nn + 15 * (b + 1) + 10, 25 + yy - 9)
                                                                                                                     Else
                                                                                                                         If sty.Substring(b, 1) = "á" Then
                                                                                                                             g.DrawString("√", fnt, Brushes.Black, xx + sx + 5 + stri + nn + 15 * b, 23 + yy - 8)
-                                                                                                                            over = True
+                                                                                                                            ver = True
                                                                                                                             g.DrawLine(pen1b, xx + sx + 15 + stri + nn + 15 * (b + 1), 25 + yy - 9, xx + sx + 15 + stri + nn + 15 * (b + 1) + 25, 25 + yy - 9)
                                                                                                                         Else
-                                                                                                                            If over = False Then
+                                                                                                                            If ver = False Then
                                                                                                                                 g.DrawString(sty.Substring(b, 1), fnt, Brushes.Black, xx + sx + 5 + stri + nn + 15 * b, 23 + yy - 12)
                                                                                                                             Else
                                                                                                                                 g.DrawString(sty.Substring(b, 1), fnt, Brushes.Black, xx + sx + 5 + stri + nn + 15 * b, 23 + yy - 8)
@@ -544,8 +544,8 @@ Partial Public Class Form51
             st = st.Remove(0, 1)
         Next i
 
-        apig.Dispose()
-        api.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
     ''************************************************
 

@@ -8,11 +8,11 @@ Partial Public Class Form51
     Sub Gyou23(xx As Integer, yy As Integer, st As String, su As Integer)
         Dim hsize, cc, gyo, xxx, A, yyyy, fff, ii, jj, kk, ll, mm, nn, hhh As Integer
         Dim zz, zzz As String
-        Dim yygure As Boolean
+        Dim ver As Boolean
         ' Scratch bitmap for the tall brackets, shared by all four bracket branches.
-        Dim bmp As New Bitmap(50, 100)
-        Dim gbmp As Graphics
-        gbmp = Graphics.FromImage(bmp)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics
+        g1 = Graphics.FromImage(bmp1)
 
         hsize = 40
         ' The 12-pixel shift puts raised items (superscripts, numerators, drawn at yy - 12) at the
@@ -23,20 +23,20 @@ Partial Public Class Form51
         xxx = 0
 
         gyo = 0
-        yygure = False
+        ver = False
         ' The For bound is read once, so the loop always runs as many passes as st had characters
         ' at entry, and the bottom of the loop drops one character per pass. A token such as $..$,
         ' &..&, @..@, ¢..¢ or #../..# is used up in a single pass. Its branch therefore appends
         ' spaces so st never runs short before the last pass. Those spaces later fall to the
         ' default branch, where they draw as blanks but still advance xxx and gyo.
         For I = 1 To st.Length
-            ' Þ and Ý draw nothing and add no width or column. They only switch yygure on and off,
+            ' Þ and Ý draw nothing and add no width or column. They only switch ver on and off,
             ' which lowers later denominator characters by 4 pixels.
             If Microsoft.VisualBasic.Left(st, 1) = "Þ" Then
-                yygure = True
+                ver = True
             Else
                 If Microsoft.VisualBasic.Left(st, 1) = "Ý" Then
-                    yygure = False
+                    ver = False
                 Else
                     '英語
                     If Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, I) < "{" Then
@@ -93,17 +93,17 @@ Partial Public Class Form51
 
                                             If Microsoft.VisualBasic.Left(st, 1) = "Í" Then
                                                 '（
-                                                gbmp.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                gbmp.DrawString("(", fnt, Brushes.Black, -7, 0)
-                                                g3.DrawImage(bmp, xx + xxx + 5, yy - 12, 50, 200)
+                                                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                g1.DrawString("(", fnt, Brushes.Black, -7, 0)
+                                                g3.DrawImage(bmp1, xx + xxx + 5, yy - 12, 50, 200)
                                                 xxx += 11
                                                 gyo += 1
                                             Else
                                                 If Microsoft.VisualBasic.Left(st, 1) = "Ì" Then
                                                     '）
-                                                    gbmp.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                    gbmp.DrawString(")", fnt, Brushes.Black, -4, 0)
-                                                    g3.DrawImage(bmp, xx + xxx + 3, yy - 12, 50, 200)
+                                                    g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                    g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                                                    g3.DrawImage(bmp1, xx + xxx + 3, yy - 12, 50, 200)
 
                                                     ' Same as the opening bracket with a smaller left
                                                     ' offset. The net advance is 14 - 5 + 3 = 12.
@@ -112,17 +112,17 @@ Partial Public Class Form51
                                                 Else
                                                     If Microsoft.VisualBasic.Left(st, 1) = "Ú" Then
                                                         '{
-                                                        gbmp.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                        gbmp.DrawString("{", fnt, Brushes.Black, -7, 0)
-                                                        g3.DrawImage(bmp, xx + xxx + 5, yy - 12, 50, 200)
+                                                        g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                        g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                                                        g3.DrawImage(bmp1, xx + xxx + 5, yy - 12, 50, 200)
                                                         xxx += 11
                                                         gyo += 1
                                                     Else
                                                         If Microsoft.VisualBasic.Left(st, 1) = "Ù" Then
                                                             '}
-                                                            gbmp.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                                                            gbmp.DrawString("}", fnt, Brushes.Black, -4, 0)
-                                                            g3.DrawImage(bmp, xx + xxx + 3, yy - 12, 50, 200)
+                                                            g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                                                            g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                                                            g3.DrawImage(bmp1, xx + xxx + 3, yy - 12, 50, 200)
 
                                                             xxx += 14 - 5 + 3
                                                             gyo += 1
@@ -337,19 +337,19 @@ Partial Public Class Form51
                                                                                                                         g3.DrawString("√", fnt, Brushes.Black, xx + xxx + 5 + 15 * K, 23 + yy - 8)
                                                                                                                         ' ß and á in the denominator draw a √ whose overline
                                                                                                                         ' starts 25 pixels right of it and runs 10 or 25
-                                                                                                                        ' pixels. They also set yygure, so the rest of the
-                                                                                                                        ' denominator sits 4 pixels lower. yygure stays set,
+                                                                                                                        ' pixels. They also set ver, so the rest of the
+                                                                                                                        ' denominator sits 4 pixels lower. ver stays set,
                                                                                                                         ' even for later fractions in the same text, until a
                                                                                                                         ' Ý marker clears it.
-                                                                                                                        yygure = True
+                                                                                                                        ver = True
                                                                                                                         g3.DrawLine(pen1b, xx + xxx + 15 + 15 * (K + 1), 25 + yy - 9, xx + xxx + 15 + 15 * (K + 1) + 10, 25 + yy - 9)
                                                                                                                     Else
                                                                                                                         If zzz.Substring(K, 1) = "á" Then
                                                                                                                             g3.DrawString("√", fnt, Brushes.Black, xx + xxx + 5 + 15 * K, 23 + yy - 8)
-                                                                                                                            yygure = True
+                                                                                                                            ver = True
                                                                                                                             g3.DrawLine(pen1b, xx + xxx + 15 + 15 * (K + 1), 25 + yy - 9, xx + xxx + 15 + 15 * (K + 1) + 25, 25 + yy - 9)
                                                                                                                         Else
-                                                                                                                            If yygure = False Then
+                                                                                                                            If ver = False Then
                                                                                                                                 g3.DrawString(zzz.Substring(K, 1), fnt, Brushes.Black, xx + xxx + 5 + 15 * K, 23 + yy - 12)
                                                                                                                                 g3.DrawString(zzz.Substring(K, 1), fnt, Brushes.Black, xx + xxx + 5 + 15 * K, 23 + yy - 12)
 
@@ -432,15 +432,15 @@ Partial Public Class Form51
                                                                                                                 Else
                                                                                                                     If zzz.Substring(K, 1) = "ß" Then
                                                                                                                         g3.DrawString("√", fnt, Brushes.Black, xx + xxx + 5 + fff + nn + 15 * K, 23 + yy - 8)
-                                                                                                                        yygure = True
+                                                                                                                        ver = True
                                                                                                                         g3.DrawLine(pen1b, xx + xxx + 15 + fff + nn + 15 * (K + 1), 25 + yy - 9, xx + xxx + 15 + fff + nn + 15 * (K + 1) + 10, 25 + yy - 9)
                                                                                                                     Else
                                                                                                                         If zzz.Substring(K, 1) = "á" Then
                                                                                                                             g3.DrawString("√", fnt, Brushes.Black, xx + xxx + 5 + fff + nn + 15 * K, 23 + yy - 8)
-                                                                                                                            yygure = True
+                                                                                                                            ver = True
                                                                                                                             g3.DrawLine(pen1b, xx + xxx + 15 + fff + nn + 15 * (K + 1), 25 + yy - 9, xx + xxx + 15 + fff + nn + 15 * (K + 1) + 25, 25 + yy - 9)
                                                                                                                         Else
-                                                                                                                            If yygure = False Then
+                                                                                                                            If ver = False Then
                                                                                                                                 g3.DrawString(zzz.Substring(K, 1), fnt, Brushes.Black, xx + xxx + 5 + fff + nn + 15 * K, 23 + yy - 12)
                                                                                                                             Else
                                                                                                                                 g3.DrawString(zzz.Substring(K, 1), fnt, Brushes.Black, xx + xxx + 5 + fff + nn + 15 * K, 23 + yy - 8)
@@ -531,8 +531,8 @@ Partial Public Class Form51
 
         Next
 
-        gbmp.Dispose()
-        bmp.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
     ''' <summary>

@@ -27,27 +27,25 @@ Partial Public Class Form51
     End Function
 
     Sub Kakko(ByVal xx As Integer, ByVal yy As Integer, ByVal bai As Integer)
-        Dim bmp2 As Bitmap = New Bitmap(30, 60)
-        Dim g As Graphics = Graphics.FromImage(bmp2)
-        g.FillRectangle(Brushes.White, 0, 0, 30, 60)
-        g.DrawString("{", fntc, Brushes.Black, 0, 0)
+        Dim bmp1 As Bitmap = New Bitmap(30, 60)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g1.DrawString("{", fntc, Brushes.Black, 0, 0)
         ' g3 and fntc must already be set. bai is the target height in pixels, not a factor. The
         ' 60-pixel bitmap is stretched to it at width 30, so bai 120 doubles the brace. The white
         ' fill covers whatever lies beneath.
-        g3.DrawImage(bmp2, xx - 10, yy - 13, 30, bai)
-        g.Dispose()
-        bmp2.Dispose()
+        g3.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
     Sub Gkakko(ByVal xx As Integer, ByVal yy As Integer, ByVal bai As Integer)
-        Dim bmp2 As Bitmap = New Bitmap(30, 60)
-        Dim g As Graphics = Graphics.FromImage(bmp2)
-        g.FillRectangle(Brushes.White, 0, 0, 30, 60)
-        g.DrawString("{", fntc, Brushes.Black, 0, 0)
-        ' Me. is required because the local g above hides the form's field. Without it the brace
-        ' would be drawn back onto its own bitmap.
-        Me.g.DrawImage(bmp2, xx - 10, yy - 13, 30, bai)
-        g.Dispose()
-        bmp2.Dispose()
+        Dim bmp1 As Bitmap = New Bitmap(30, 60)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g1.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 End Class

@@ -122,25 +122,25 @@ Public Class Form61
     ''' 13). The opaque tile covers whatever lies under it.
     ''' </summary>
     Sub Kakko(ByVal xx As Integer, ByVal yy As Integer, ByVal bai As Integer)
-        Dim civ4 As New Bitmap(30, 60)
-        Dim cg4 As Graphics = Graphics.FromImage(civ4)
-        cg4.FillRectangle(Brushes.White, 0, 0, 30, 60)
-        cg4.DrawString("{", fntc, Brushes.Black, 0, 0)
-        g3.DrawImage(civ4, xx - 10, yy - 13, 30, bai)
-        cg4.Dispose()
-        civ4.Dispose()
+        Dim bmp1 As New Bitmap(30, 60)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g1.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g3.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
     ''' <summary>
     ''' Same as Kakko, but drawn onto img.
     ''' </summary>
     Sub Gkakko(ByVal xx As Integer, ByVal yy As Integer, ByVal bai As Integer)
-        Dim civ4 As New Bitmap(30, 60)
-        Dim cg4 As Graphics = Graphics.FromImage(civ4)
-        cg4.FillRectangle(Brushes.White, 0, 0, 30, 60)
-        cg4.DrawString("{", fntc, Brushes.Black, 0, 0)
-        g.DrawImage(civ4, xx - 10, yy - 13, 30, bai)
-        cg4.Dispose()
-        civ4.Dispose()
+        Dim bmp1 As New Bitmap(30, 60)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g1.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
     ''' <summary>
     ''' Draws one line of markup into img through g, starting at (xx, yy + 12) and moving down 40 px
@@ -152,8 +152,8 @@ Public Class Form61
         Dim rootx, rootlen As Integer
         Dim staa, stbb, stcc, stdd As String
         If st = "" Then Exit Sub
-        Dim b4 As New Bitmap(50, 100)
-        Dim g4 As Graphics = Graphics.FromImage(b4)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
         Dim ver As Boolean = False
 
         gyou = 40
@@ -208,27 +208,27 @@ Public Class Form61
                 moji = moji + 12
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Í" Then
-                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g4.DrawString("(", fnt, Brushes.Black, -7, 0)
-                g.DrawImage(b4, xx + moji + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("(", fnt, Brushes.Black, -7, 0)
+                g.DrawImage(bmp1, xx + moji + 5, yy - 12, 50, 200)
                 moji = moji + 11
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ì" Then
-                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g4.DrawString(")", fnt, Brushes.Black, -4, 0)
-                g.DrawImage(b4, xx + moji + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                g.DrawImage(bmp1, xx + moji + 3, yy - 12, 50, 200)
                 moji = moji + 14 - 5 + 3
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ú" Then
-                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g4.DrawString("{", fnt, Brushes.Black, -7, 0)
-                g.DrawImage(b4, xx + moji + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                g.DrawImage(bmp1, xx + moji + 5, yy - 12, 50, 200)
                 moji = moji + 11
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ù" Then
-                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g4.DrawString("}", fnt, Brushes.Black, -4, 0)
-                g.DrawImage(b4, xx + moji + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                g.DrawImage(bmp1, xx + moji + 3, yy - 12, 50, 200)
                 moji = moji + 14 - 5 + 3
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "&" Then
@@ -549,8 +549,8 @@ Public Class Form61
             st = st.Remove(0, 1)
         Next
 
-        g4.Dispose()
-        b4.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
     ''' <summary>
@@ -560,8 +560,8 @@ Public Class Form61
     Sub Gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
         Dim moji, gyou, sa, sa2, aa, bb, a2, a3, a4, hh, ss, mlen, mlen2 As Integer
         Dim staa, stbb, stcc, stdd As String
-        Dim b4 As New Bitmap(50, 100)
-        Dim g4 As Graphics = Graphics.FromImage(b4)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
         gyou = 40
         yy = 12 + yy
@@ -611,27 +611,27 @@ Public Class Form61
                 moji = moji + 12
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Í" Then
-                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g4.DrawString("(", fnt, Brushes.Black, -7, 0)
-                g3.DrawImage(b4, xx + moji + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("(", fnt, Brushes.Black, -7, 0)
+                g3.DrawImage(bmp1, xx + moji + 5, yy - 12, 50, 200)
                 moji = moji + 11
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ì" Then
-                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g4.DrawString(")", fnt, Brushes.Black, -4, 0)
-                g3.DrawImage(b4, xx + moji + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                g3.DrawImage(bmp1, xx + moji + 3, yy - 12, 50, 200)
                 moji = moji + 14 - 5 + 3
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ú" Then
-                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g4.DrawString("{", fnt, Brushes.Black, -7, 0)
-                g3.DrawImage(b4, xx + moji + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                g3.DrawImage(bmp1, xx + moji + 5, yy - 12, 50, 200)
                 moji = moji + 11
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ù" Then
-                g4.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g4.DrawString("}", fnt, Brushes.Black, -4, 0)
-                g3.DrawImage(b4, xx + moji + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                g3.DrawImage(bmp1, xx + moji + 3, yy - 12, 50, 200)
                 moji = moji + 14 - 5 + 3
                 sa = sa + 1
             ElseIf Strings.Left(st, 1) = "&" Then
@@ -921,8 +921,8 @@ Public Class Form61
             End If
             st = st.Remove(0, 1)
         Next
-        g4.Dispose()
-        b4.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
     ''' <summary>

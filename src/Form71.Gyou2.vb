@@ -20,16 +20,16 @@ Partial Public Class Form71
         Dim gg11 As Integer, gg111 As Integer, gg4 As Integer
         Dim aa As Integer, bb As Integer
 
-        Dim bm As Bitmap
+        Dim bmp1 As Bitmap
 
         If st = "" Then Exit Sub
 
         ' Scratch bitmap for tall brackets. A glyph drawn into this 50x100 image is stretched to
         ' 50x200 on the form, so the bracket spans both rows of a stacked fraction.
-        bm = New Bitmap(50, 100)   'Bitmapオブジェクトを作成
-        Dim bg As Graphics = Graphics.FromImage(bm)
+        bmp1 = New Bitmap(50, 100)   'Bitmapオブジェクトを作成
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
-        Dim sq As Boolean = False
+        Dim ver As Boolean = False
 
         Dim zz111 As Integer
         ' Vertical step per wrapped line, in pixels.
@@ -45,12 +45,12 @@ Partial Public Class Form71
         ' at the end. Branches that consume a whole marked span pad st with spaces so it never
         ' runs empty before the last pass; the padding is drawn as blank advance.
         For zz111 = 1 To st.Length
-            ' Þ and Ý switch sq on and off. sq decides whether bottom-row fraction characters sit
+            ' Þ and Ý switch ver on and off. ver decides whether bottom-row fraction characters sit
             ' at yy-8 or yy-12.
             If Strings.Left(st, 1) = "Þ" Then
-                sq = True
+                ver = True
             ElseIf Strings.Left(st, 1) = "Ý" Then
-                sq = False
+                ver = False
             ElseIf Strings.Left(st, 1) >= "a" And Strings.Left(st, zz111) < "{" Then   'アルファベット小文字のとき
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + zxx, yy - 6 + 2)
                 ' Lowercase letters use fntcc, 2 px above yy-6. m and w advance 22 px, and others
@@ -96,32 +96,32 @@ Partial Public Class Form71
             ElseIf Strings.Left(st, 1) = "Í" Then
                 ' The bitmap is reused, so it must be cleared before each bracket or the previous
                 ' glyph would show through.
-                bg.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                bg.DrawString("(", fnt, Brushes.Black, -7, 0)
-                g.DrawImage(bm, xx + zxx + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("(", fnt, Brushes.Black, -7, 0)
+                g.DrawImage(bmp1, xx + zxx + 5, yy - 12, 50, 200)
                 '丸括弧の符号は上の線が必要で、ほかに大きくなる
                 zxx = zxx + 11
                 zzyy = zzyy + 1
             ElseIf Strings.Left(st, 1) = "Ì" Then
-                bg.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                bg.DrawString(")", fnt, Brushes.Black, -4, 0)
-                g.DrawImage(bm, xx + zxx + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                g.DrawImage(bmp1, xx + zxx + 3, yy - 12, 50, 200)
                 '丸括弧の符号は上の線が必要で、ほかに大きくなる
                 zxx = zxx + (14 - 5) + 3
                 zzyy = zzyy + 1
 
             ElseIf Strings.Left(st, 1) = "Ú" Then
-                bg.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                bg.DrawString("{", fnt, Brushes.Black, -7, 0)
-                g.DrawImage(bm, xx + zxx + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                g.DrawImage(bmp1, xx + zxx + 5, yy - 12, 50, 200)
 
                 zxx = zxx + 11
                 zzyy = zzyy + 1
             ElseIf Strings.Left(st, 1) = "Ù" Then
 
-                bg.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                bg.DrawString("}", fnt, Brushes.Black, -4, 0)
-                g.DrawImage(bm, xx + zxx + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                g.DrawImage(bmp1, xx + zxx + 3, yy - 12, 50, 200)
                 zxx = zxx + 14 - 5 + 3
                 zzyy = zzyy + 1
 
@@ -300,18 +300,18 @@ Partial Public Class Form71
                                 g.DrawString("2", fntt, Brushes.Black, xx + zxx + 5 + 15 * zy, 23 + yy - 12 + 2)
                             ElseIf txt2.Substring(zy, 1) = "ß" Then   '小問と平方根＿と中数
                                 ' ß and á draw a root in the bottom row with a 10 px or 25 px
-                                ' overline. They set sq, which lowers later bottom characters by 4
+                                ' overline. They set ver, which lowers later bottom characters by 4
                                 ' px for the rest of this call.
                                 g.DrawString("√", fnt, Brushes.Black, xx + zxx + 5 + 15 * zy, 23 + yy - 8)
-                                sq = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + zxx + 15 + 15 * (zy + 1), 25 + yy - 9, xx + zxx + 15 + 15 * (zy + 1) + 10, 25 + yy - 9)
                             ElseIf txt2.Substring(zy, 1) = "á" Then '平方根＿と中数
 
                                 g.DrawString("√", fnt, Brushes.Black, xx + zxx + 5 + 15 * zy, 23 + yy - 8)
-                                sq = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + zxx + 15 + 15 * (zy + 1), 25 + yy - 9, xx + zxx + 15 + 15 * (zy + 1) + 25, 25 + yy - 9)
                             Else
-                                If sq = False Then
+                                If ver = False Then
                                     g.DrawString(txt2.Substring(zy, 1), fnt, Brushes.Black, xx + zxx + 5 + 15 * zy, 23 + yy - 12)
                                     g.DrawString(txt2.Substring(zy, 1), fnt, Brushes.Black, xx + zxx + 5 + 15 * zy, 23 + yy - 12)
                                 Else
@@ -389,14 +389,14 @@ Partial Public Class Form71
                                 g.DrawString("2", fntt, Brushes.Black, xx + zxx + 5 + gg3 + gg2 + 15 * zy, 23 + yy - 12 + 2)
                             ElseIf txt2.Substring(zy, 1) = "ß" Then   '小問と平方根＿と中数
                                 g.DrawString("√", fnt, Brushes.Black, xx + zxx + 5 + gg3 + gg2 + 15 * zy, 23 + yy - 8)
-                                sq = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + zxx + 15 + gg3 + gg2 + 15 * (zy + 1), 25 + yy - 9, xx + zxx + 15 + gg3 + gg2 + 15 * (zy + 1) + 10, 25 + yy - 9)
                             ElseIf txt2.Substring(zy, 1) = "á" Then '平方根＿と中数
                                 g.DrawString("√", fnt, Brushes.Black, xx + zxx + 5 + gg3 + gg2 + 15 * zy, 23 + yy - 8)
-                                sq = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + zxx + 15 + gg3 + gg2 + 15 * (zy + 1), 25 + yy - 9, xx + zxx + 15 + gg3 + gg2 + 15 * (zy + 1) + 25, 25 + yy - 9)
                             Else
-                                If sq = False Then
+                                If ver = False Then
                                     g.DrawString(txt2.Substring(zy, 1), fnt, Brushes.Black, xx + zxx + 5 + gg3 + gg2 + 15 * zy, 23 + yy - 12)
                                 Else
                                     g.DrawString(txt2.Substring(zy, 1), fnt, Brushes.Black, xx + zxx + 5 + gg3 + gg2 + 15 * zy, 23 + yy - 8)
@@ -456,8 +456,8 @@ Partial Public Class Form71
             st = st.Remove(0, 1)
 
         Next
-        bg.Dispose()
-        bm.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
 End Class

@@ -11,26 +11,26 @@ Partial Public Class Form71
         Dim su5 As Integer, hh As Integer, ku() As Integer, hh2 As Integer, j As Integer, k As Integer, L As Integer
         Dim h As Integer, tty As String, tty2 As String, tty3 As String
         Dim cy As Integer
-        Dim rt As Boolean, sasa As Integer
-        Dim myBitmap As New Bitmap(50, 100)
+        Dim ver As Boolean, sasa As Integer
+        Dim bmp1 As New Bitmap(50, 100)
         'Bitmap作成時にPixelFormatを指定しない
-        Dim g2 As Graphics = Graphics.FromImage(myBitmap)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
         '変数に格納
         cx = 40
         cy = 12 + yy
         xx1 = 0
         su2 = 0
-        rt = False
+        ver = False
         ' The pass count is fixed from the original length, but $, &, @, ¢ and # blocks each
         ' consume several characters in one pass. Each such block appends spaces so st never runs
         ' empty, because Remove(0, 1) on an empty string throws. The extra spaces are drawn as
         ' blanks at the end.
         For u = 1 To st.Length
             If Strings.Left(st, 1) = "Þ" Then '根号スタート
-                rt = True
+                ver = True
             ElseIf Strings.Left(st, 1) = "Ý" Then '根号終了
-                rt = False
+                ver = False
 
             ElseIf Strings.Left(st, 1) >= "a" And Strings.Left(st, u) < "{" Then 'small単語
 
@@ -80,34 +80,34 @@ Partial Public Class Form71
                 su2 = su2 + 1
             ElseIf Strings.Left(st, 1) = "Í" Then '丸括弧
 
-                ' myBitmap is reused for every bracket, so it is cleared to white first. The
+                ' bmp1 is reused for every bracket, so it is cleared to white first. The
                 ' 50x100 image is drawn stretched to 50x200, which doubles the bracket's height so
                 ' it spans a stacked fraction. It also paints over whatever g3 already shows in
                 ' that block.
-                g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g2.DrawString("(", fnt, Brushes.Black, -7, 0)
-                g3.DrawImage(myBitmap, xx + xx1 + 5, cy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("(", fnt, Brushes.Black, -7, 0)
+                g3.DrawImage(bmp1, xx + xx1 + 5, cy - 12, 50, 200)
 
                 ' The net advance is 11 px for an opening bracket and 12 px for a closing one.
                 xx1 = xx1 + 14 - 5 - 3 + 5 - 3 + 3
                 su2 = su2 + 1
             ElseIf Strings.Left(st, 1) = "Ì" Then '丸括弧
-                g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g2.DrawString(")", fnt, Brushes.Black, -4, 0)
-                g3.DrawImage(myBitmap, xx + xx1 + 3, cy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString(")", fnt, Brushes.Black, -4, 0)
+                g3.DrawImage(bmp1, xx + xx1 + 3, cy - 12, 50, 200)
                 xx1 = xx1 + 14 - 5 + 3
                 su2 = su2 + 1
             ElseIf Strings.Left(st, 1) = "Ú" Then '中括弧
-                g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g2.DrawString("{", fnt, Brushes.Black, -7, 0)
-                g3.DrawImage(myBitmap, xx + xx1 + 5, cy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("{", fnt, Brushes.Black, -7, 0)
+                g3.DrawImage(bmp1, xx + xx1 + 5, cy - 12, 50, 200)
                 xx1 = xx1 + 14 - 5 - 3 + 5 - 3 + 3
                 su2 = su2 + 1
             ElseIf Strings.Left(st, 1) = "Ù" Then '中括弧
 
-                g2.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g2.DrawString("}", fnt, Brushes.Black, -4, 0)
-                g3.DrawImage(myBitmap, xx + xx1 + 3, cy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("}", fnt, Brushes.Black, -4, 0)
+                g3.DrawImage(bmp1, xx + xx1 + 3, cy - 12, 50, 200)
                 xx1 = xx1 + 14 - 5 + 3
                 su2 = su2 + 1
             ElseIf Strings.Left(st, 1) = "&" Then '根号
@@ -297,17 +297,17 @@ Partial Public Class Form71
                             ElseIf tty2.Substring(i, 1) = "ß" Then
                                 '平方根
                                 g3.DrawString("√", fnt, Brushes.Black, CSng(xx + xx1 + 5 + 15 * i), CSng(23 + cy - 12 + 4))
-                                ' rt stays True for the rest of the call unless a Ý follows, so
+                                ' ver stays True for the rest of the call unless a Ý follows, so
                                 ' later denominator characters in this call are drawn 4 px lower,
                                 ' under the root.
-                                rt = True
+                                ver = True
                                 g3.DrawLine(pen1b, xx + xx1 + 15 + 15 * (i + 1), 25 + cy - 12 + 3, xx + xx1 + 15 + 15 * (i + 1) + 10, 25 + cy - 12 + 3)
                             ElseIf tty2.Substring(i, 1) = "á" Then
                                 g3.DrawString("√", fnt, Brushes.Black, CSng(xx + xx1 + 5 + 15 * i), CSng(23 + cy - 12 + 4))
-                                rt = True
+                                ver = True
                                 g3.DrawLine(pen1b, xx + xx1 + 15 + 15 * (i + 1), 25 + cy - 12 + 3, xx + xx1 + 15 + 15 * (i + 1) + 25, 25 + cy - 12 + 3)
                             Else
-                                If rt = False Then
+                                If ver = False Then
                                     g3.DrawString(tty2.Substring(i, 1), fnt, Brushes.Black, CSng(xx + xx1 + 5 + 15 * i), CSng(23 + cy - 12))
                                     g3.DrawString(tty2.Substring(i, 1), fnt, Brushes.Black, CSng(xx + xx1 + 5 + 15 * i), CSng(23 + cy - 12))
                                 Else
@@ -380,14 +380,14 @@ Partial Public Class Form71
                                 g3.DrawString("2", fntt, Brushes.Black, CSng(xx + xx1 + 5 + keta3 + keta2 + 15 * i), CSng(23 + cy - 12 + 2))
                             ElseIf tty2.Substring(i, 1) = "ß" Then
                                 g3.DrawString("√", fnt, Brushes.Black, CSng(xx + xx1 + 5 + keta3 + keta2 + 15 * i), CSng(23 + cy - 12 + 4))
-                                rt = True
+                                ver = True
                                 g3.DrawLine(pen1b, xx + xx1 + 15 + keta3 + keta2 + 15 * (i + 1), 25 + cy - 12 + 3, xx + xx1 + 15 + keta3 + keta2 + 15 * (i + 1) + 10, 25 + cy - 12 + 3)
                             ElseIf tty2.Substring(i, 1) = "á" Then
                                 g3.DrawString("√", fnt, Brushes.Black, CSng(xx + xx1 + 5 + keta3 + keta2 + 15 * i), CSng(23 + cy - 12 + 4))
-                                rt = True
+                                ver = True
                                 g3.DrawLine(pen1b, xx + xx1 + 15 + keta3 + keta2 + 15 * (i + 1), 25 + cy - 12 + 3, xx + xx1 + 15 + keta3 + keta2 + 15 * (i + 1) + 25, 25 + cy - 12 + 3)
                             Else
-                                If rt = False Then
+                                If ver = False Then
                                     g3.DrawString(tty2.Substring(i, 1), fnt, Brushes.Black, CSng(xx + xx1 + 5 + keta3 + keta2 + 15 * i), CSng(23 + cy - 12))
                                 Else
                                     g3.DrawString(tty2.Substring(i, 1), fnt, Brushes.Black, CSng(xx + xx1 + 5 + keta3 + keta2 + 15 * i), CSng(23 + cy - 12 + 4))
@@ -442,8 +442,8 @@ Partial Public Class Form71
 
         Next
 
-        g2.Dispose()
-        myBitmap.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
     ''' <summary>

@@ -42,15 +42,15 @@ ByVal iLength As Integer) As String
     ''' </summary>
     Public Sub Kakko(xx As Integer, yy As Integer, bai As Integer)
 
-        Dim bm As New Bitmap(30, 60)
-        Dim g4 As Drawing.Graphics = Drawing.Graphics.FromImage(bm)
-        g4.FillRectangle(Brushes.White, 0, 0, 30, 60)
-        g4.DrawString("{", fntc, Brushes.Black, 0, 0)
-        g3.DrawImage(bm, xx - 10, yy - 13, 30, bai)
+        Dim bmp1 As New Bitmap(30, 60)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g1.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g3.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
 
 
-        g4.Dispose()
-        bm.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
     ''' <summary>
@@ -58,15 +58,15 @@ ByVal iLength As Integer) As String
     ''' </summary>
     Public Sub Gkakko(xx As Integer, yy As Integer, bai As Integer)
 
-        Dim bm As New Bitmap(30, 60)
-        Dim g4 As Drawing.Graphics = Drawing.Graphics.FromImage(bm)
-        g4.FillRectangle(Brushes.White, 0, 0, 30, 60)
-        g4.DrawString("{", fntc, Brushes.Black, 0, 0)
-        g.DrawImage(bm, xx - 10, yy - 13, 30, bai)
+        Dim bmp1 As New Bitmap(30, 60)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g1.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
 
 
-        g4.Dispose()
-        bm.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
 

@@ -163,25 +163,25 @@ Public MustInherit Class InsatuBase
     ''' g3. The -10 and -13 offsets put the glyph's ink at (xx, yy).
     ''' </summary>
     Public Sub kakko(ByVal xx As Integer, ByVal yy As Integer, ByVal bai As Integer)
-        Dim img As New Bitmap(30, 60)
-        Dim g As Graphics = Graphics.FromImage(img)
-        g.FillRectangle(Brushes.White, 0, 0, 30, 60)
-        g.DrawString("{", fntc, Brushes.Black, 0, 0)
-        g3.DrawImage(img, xx - 10, yy - 13, 30, bai)
-        g.Dispose()
-        img.Dispose()
+        Dim bmp1 As New Bitmap(30, 60)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g1.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g3.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
     ''' <summary>
     ''' Same as kakko but drawn on the page g.
     ''' </summary>
     Public Sub gkakko(ByVal xx As Integer, ByVal yy As Integer, ByVal bai As Integer)
-        Dim kimg As New Bitmap(30, 60)
-        Dim kg As Graphics = Graphics.FromImage(kimg)
-        kg.FillRectangle(Brushes.White, 0, 0, 30, 60)
-        kg.DrawString("{", fntc, Brushes.Black, 0, 0)
-        g.DrawImage(kimg, xx - 10, yy - 13, 30, bai)
-        kg.Dispose()
-        kimg.Dispose()
+        Dim bmp1 As New Bitmap(30, 60)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
+        g1.FillRectangle(Brushes.White, 0, 0, 30, 60)
+        g1.DrawString("{", fntc, Brushes.Black, 0, 0)
+        g.DrawImage(bmp1, xx - 10, yy - 13, 30, bai)
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
     ''' <summary>
     ''' Draws the markup string st on the page starting at (xx, yy) and wraps it. su is the line
@@ -195,11 +195,11 @@ Public MustInherit Class InsatuBase
         ' Left(st,1)と@を"と変更    su=行の制限長さ、小文字の半分で数える
         ' 1バイト文字かどうかの判定
         ' 2011 12 15  「？」に対応
-        Dim img6 As New Bitmap(50, 100)
-        Dim g6 As Graphics = Graphics.FromImage(img6)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
         Dim nn As Integer
-        Dim hpf As Boolean = False
+        Dim ver As Boolean = False
         Dim xp, yp, j, i, n, k, s, n2, k2, sh As Integer
         Dim ofs, n3, k3 As Integer
         Dim mport1, mport2 As String
@@ -216,13 +216,13 @@ Public MustInherit Class InsatuBase
         ' consumed in a single pass, so they append spaces to st. Without those spaces the fixed
         ' number of passes would call Remove on an empty string, which throws.
         For nn = 1 To st.Length
-            ' Þ sets and Ý clears hpf. While hpf is set, plain denominator characters of a
+            ' Þ sets and Ý clears ver. While ver is set, plain denominator characters of a
             ' fraction are drawn 4 pixels lower (yy - 8 instead of yy - 12). Neither marker is
             ' drawn, and neither adds to the width.
             If Microsoft.VisualBasic.Left(st, 1) = "Þ" Then
-                hpf = True
+                ver = True
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ý" Then
-                hpf = False
+                ver = False
             ElseIf Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, nn) < "{" Then
                 g.DrawString(Microsoft.VisualBasic.Left(st, 1), fonttype3, Brushes.Black, xx + xp, yy - 6 + 2)
                 ' m and w are wider in the italic font, so they advance 22 pixels instead of 15.
@@ -273,27 +273,27 @@ Public MustInherit Class InsatuBase
                 ' The bracket is drawn into a 50 by 100 bitmap and then stretched to 50 by 200.
                 ' The doubled height lets it span a stacked fraction. The white fill covers
                 ' whatever was underneath.
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("(", fonttype1, Brushes.Black, -7, 0)
-                g.DrawImage(img6, xx + xp + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("(", fonttype1, Brushes.Black, -7, 0)
+                g.DrawImage(bmp1, xx + xp + 5, yy - 12, 50, 200)
                 xp = xp + 11
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ì" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString(")", fonttype1, Brushes.Black, -4, 0)
-                g.DrawImage(img6, xx + xp + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString(")", fonttype1, Brushes.Black, -4, 0)
+                g.DrawImage(bmp1, xx + xp + 3, yy - 12, 50, 200)
                 xp = xp + 14 - 5 + 3
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ú" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("{", fonttype1, Brushes.Black, -7, 0)
-                g.DrawImage(img6, xx + xp + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("{", fonttype1, Brushes.Black, -7, 0)
+                g.DrawImage(bmp1, xx + xp + 5, yy - 12, 50, 200)
                 xp = xp + 11
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ù" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("}", fonttype1, Brushes.Black, -4, 0)
-                g.DrawImage(img6, xx + xp + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("}", fonttype1, Brushes.Black, -4, 0)
+                g.DrawImage(bmp1, xx + xp + 3, yy - 12, 50, 200)
                 xp = xp + 14 - 5 + 3
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "&" Then
@@ -473,17 +473,17 @@ Public MustInherit Class InsatuBase
                                 g.DrawString("2", fonttype2, Brushes.Black, xx + xp + 5 + 15 * k, 23 + yy - 12 + 2)
                             ElseIf mport2.Substring(k, 1) = "ß" Then
                                 ' ß and á draw a root sign with an overbar 10 or 25 pixels long.
-                                ' They also set hpf, so every later plain character, including
+                                ' They also set ver, so every later plain character, including
                                 ' ones outside this fraction, is drawn 4 pixels lower until Ý
                                 ' clears it.
                                 g.DrawString("√", fonttype1, Brushes.Black, xx + xp + 5 + 15 * k, 23 + yy - 8)
-                                hpf = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + xp + 15 + 15 * (k + 1), 25 + yy - 9, xx + xp + 15 + 15 * (k + 1) + 10, 25 + yy - 9)
                             ElseIf mport2.Substring(k, 1) = "á" Then
                                 g.DrawString("√", fonttype1, Brushes.Black, xx + xp + 5 + 15 * k, 23 + yy - 8)
-                                hpf = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + xp + 15 + 15 * (k + 1), 25 + yy - 9, xx + xp + 15 + 15 * (k + 1) + 25, 25 + yy - 9)
-                            ElseIf hpf = False Then
+                            ElseIf ver = False Then
                                 g.DrawString(mport2.Substring(k, 1), fonttype1, Brushes.Black, xx + xp + 5 + 15 * k, 23 + yy - 12)
                                 g.DrawString(mport2.Substring(k, 1), fonttype1, Brushes.Black, xx + xp + 5 + 15 * k, 23 + yy - 12)
                             Else
@@ -551,13 +551,13 @@ Public MustInherit Class InsatuBase
                                 g.DrawString("2", fonttype2, Brushes.Black, xx + xp + 5 + ofs + k3 + 15 * k, 23 + yy - 12 + 2)
                             ElseIf mport2.Substring(k, 1) = "ß" Then
                                 g.DrawString("√", fonttype1, Brushes.Black, xx + xp + 5 + ofs + k3 + 15 * k, 23 + yy - 8)
-                                hpf = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + xp + 15 + ofs + k3 + 15 * (k + 1), 25 + yy - 9, xx + xp + 15 + ofs + k3 + 15 * (k + 1) + 10, 25 + yy - 9)
                             ElseIf mport2.Substring(k, 1) = "á" Then
                                 g.DrawString("√", fonttype1, Brushes.Black, xx + xp + 5 + ofs + k3 + 15 * k, 23 + yy - 8)
-                                hpf = True
+                                ver = True
                                 g.DrawLine(pen1b, xx + xp + 15 + ofs + k3 + 15 * (k + 1), 25 + yy - 9, xx + xp + 15 + ofs + k3 + 15 * (k + 1) + 25, 25 + yy - 9)
-                            ElseIf hpf = False Then
+                            ElseIf ver = False Then
                                 g.DrawString(mport2.Substring(k, 1), fonttype1, Brushes.Black, xx + xp + 5 + ofs + k3 + 15 * k, 23 + yy - 12)
                             Else
                                 g.DrawString(mport2.Substring(k, 1), fonttype1, Brushes.Black, xx + xp + 5 + ofs + k3 + 15 * k, 23 + yy - 8)
@@ -614,8 +614,8 @@ Public MustInherit Class InsatuBase
             st = st.Remove(0, 1)
         Next
 
-        g6.Dispose()
-        img6.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
     ''' <summary>
     ''' Uses the same markup and wrapping rules as gyou2 but draws onto g3. There is no Þ or Ý
@@ -625,11 +625,11 @@ Public MustInherit Class InsatuBase
         ' Left(st,1)と@を"と変更    su=行の制限長さ、小文字の半分で数える
         ' 1バイト文字かどうかの判定
         ' 2011 12 15  「？」に対応
-        Dim img6 As New Bitmap(50, 100)
-        Dim g6 As Graphics = Graphics.FromImage(img6)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
         Dim nn As Integer
-        Dim hpf As Boolean = False
+        Dim ver As Boolean = False
         Dim xp, yp, j, i, n, k, s, n2, k2, sh As Integer
         Dim ofs, n3, k3 As Integer
         Dim mport1, mport2 As String
@@ -677,27 +677,27 @@ Public MustInherit Class InsatuBase
                 xp = xp + 12
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Í" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("(", fonttype1, Brushes.Black, -7, 0)
-                g3.DrawImage(img6, xx + xp + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("(", fonttype1, Brushes.Black, -7, 0)
+                g3.DrawImage(bmp1, xx + xp + 5, yy - 12, 50, 200)
                 xp = xp + 11
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ì" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString(")", fonttype1, Brushes.Black, -4, 0)
-                g3.DrawImage(img6, xx + xp + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString(")", fonttype1, Brushes.Black, -4, 0)
+                g3.DrawImage(bmp1, xx + xp + 3, yy - 12, 50, 200)
                 xp = xp + 14 - 5 + 3
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ú" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("{", fonttype1, Brushes.Black, -7, 0)
-                g3.DrawImage(img6, xx + xp + 5, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("{", fonttype1, Brushes.Black, -7, 0)
+                g3.DrawImage(bmp1, xx + xp + 5, yy - 12, 50, 200)
                 xp = xp + 11
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ù" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("}", fonttype1, Brushes.Black, -4, 0)
-                g3.DrawImage(img6, xx + xp + 3, yy - 12, 50, 200)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("}", fonttype1, Brushes.Black, -4, 0)
+                g3.DrawImage(bmp1, xx + xp + 3, yy - 12, 50, 200)
                 xp = xp + 14 - 5 + 3
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "&" Then
@@ -928,8 +928,8 @@ Public MustInherit Class InsatuBase
             End If
             st = st.Remove(0, 1)
         Next
-        g6.Dispose()
-        img6.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
     End Sub
 
     ''' <summary>
@@ -942,11 +942,11 @@ Public MustInherit Class InsatuBase
         ' Left(st,1)と@を"と変更    su=行の制限長さ、小文字の半分で数える
         ' 1バイト文字かどうかの判定
         ' 2011 12 15  「？」に対応
-        Dim img6 As New Bitmap(50, 100)
-        Dim g6 As Graphics = Graphics.FromImage(img6)
+        Dim bmp1 As New Bitmap(50, 100)
+        Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
         Dim nn, x, y, intx As Integer
-        Dim hpf As Boolean = False
+        Dim ver As Boolean = False
         Dim xp, yp, j, i, n, k, s, n2, k2, sh As Integer
         Dim ofs, n3, k3 As Integer
         Dim mport1, mport2 As String
@@ -958,9 +958,9 @@ Public MustInherit Class InsatuBase
         s = 0
         For nn = 1 To st.Length
             If Microsoft.VisualBasic.Left(st, 1) = "Þ" Then
-                hpf = True
+                ver = True
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ý" Then
-                hpf = False
+                ver = False
             ElseIf Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, nn) < "{" Then
                 If Microsoft.VisualBasic.Left(st, 1) = "m" Or Microsoft.VisualBasic.Left(st, 1) = "w" Then
                     xp = xp + 22
@@ -997,23 +997,23 @@ Public MustInherit Class InsatuBase
                 xp = xp + 12
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Í" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("(", fonttype1, Brushes.Black, -7, 0)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("(", fonttype1, Brushes.Black, -7, 0)
                 xp = xp + 11
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ì" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString(")", fonttype1, Brushes.Black, -4, 0)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString(")", fonttype1, Brushes.Black, -4, 0)
                 xp = xp + 14 - 5 + 3
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ú" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("{", fonttype1, Brushes.Black, -7, 0)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("{", fonttype1, Brushes.Black, -7, 0)
                 xp = xp + 11
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "Ù" Then
-                g6.FillRectangle(Brushes.White, 0, 0, 50, 100)
-                g6.DrawString("}", fonttype1, Brushes.Black, -4, 0)
+                g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
+                g1.DrawString("}", fonttype1, Brushes.Black, -4, 0)
                 xp = xp + 14 - 5 + 3
                 s = s + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "&" Then
@@ -1136,10 +1136,10 @@ Public MustInherit Class InsatuBase
                             If mport2.Substring(k, 1) >= "a" And mport2.Substring(k, 1) <= "z" Then
                             ElseIf mport2.Substring(k, 1) = "^" Then
                             ElseIf mport2.Substring(k, 1) = "ß" Then
-                                hpf = True
+                                ver = True
                             ElseIf mport2.Substring(k, 1) = "á" Then
-                                hpf = True
-                            ElseIf hpf = False Then
+                                ver = True
+                            ElseIf ver = False Then
                             Else
                             End If
                         Next
@@ -1183,10 +1183,10 @@ Public MustInherit Class InsatuBase
                             If mport2.Substring(k, 1) >= "a" And mport2.Substring(k, 1) <= "z" Then
                             ElseIf mport2.Substring(k, 1) = "^" Then
                             ElseIf mport2.Substring(k, 1) = "ß" Then
-                                hpf = True
+                                ver = True
                             ElseIf mport2.Substring(k, 1) = "á" Then
-                                hpf = True
-                            ElseIf hpf = False Then
+                                ver = True
+                            ElseIf ver = False Then
                             Else
                             End If
                         Next
@@ -1220,8 +1220,8 @@ Public MustInherit Class InsatuBase
             End If
             st = st.Remove(0, 1)
         Next
-        g6.Dispose()
-        img6.Dispose()
+        g1.Dispose()
+        bmp1.Dispose()
         Return intx
     End Function
 
