@@ -4,8 +4,8 @@ Partial Public Class Form11
     ''' assigned before the call. su is the row width used for wrapping.
     ''' </summary>
     Sub Gyou2(xx As Integer, yy As Integer, st As String, su As Integer)
-        Dim set1, set2, siz, ptr1a, lf1, lf2, i, j, k, ptr1, ptr2, ptr3, ptr4, ptr5, ptr6, ptr7, outadd As Integer
-        Dim wk1, wk2, wk4, wk5, wk6 As String
+        Dim set1, siz, ptr1a, lf1, i, ptr1, ptr2, ptr3, ptr4, ptr5, ptr6, outadd As Integer
+        Dim wk1, wk2, wk4 As String
         If st = "" Then Exit Sub
         Dim bmp1 As New Bitmap(50, 100)
         Dim g1 As Graphics = Graphics.FromImage(bmp1)
@@ -16,7 +16,7 @@ Partial Public Class Form11
         yy = 12 + yy
         ptr1a = 0
         ptr1 = 0
-        Dim n, kk, ptr8, ptr9 As Integer
+        Dim n, ptr8, ptr9 As Integer
         ' The loop runs a fixed number of times, set by the starting length, and each pass drops
         ' one character at the end. A marker that uses up a whole span therefore pads st with
         ' spaces, so st never runs out before the last pass. Those spaces are then drawn as blanks
@@ -191,7 +191,6 @@ Partial Public Class Form11
                 ptr1a = ptr1a + 12
                 ptr1 = ptr1 + 1
             ElseIf Microsoft.VisualBasic.Left(st, 1) = "#" Then
-                Dim wk1a, wk2a As String
                 st = st.Remove(0, 1) + "  "
                 ptr2 = st.IndexOf("/")
                 wk1 = Microsoft.VisualBasic.Left(st, ptr2)

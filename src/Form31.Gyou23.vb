@@ -4,7 +4,7 @@ Partial Public Class Form31
         Dim bmp1 As New Bitmap(50, 100)
         Dim g1 As Graphics = Graphics.FromImage(bmp1)
         Dim xs As String
-        Dim p, q, r, s As String
+        Dim p, q, s As String
 
         Dim a, b, c, d, e, f, h, i, j, k, l, m, n, o As Integer
         Dim ver As Boolean

@@ -6,8 +6,8 @@ Partial Public Class Form51
         ' wraps after about su full-width characters. sx is the x offset on the current line, and
         ' sy counts the width units placed on it.
         Dim sx, sy, changyou As Integer
-        Dim i, j, i0, i1, mizoue As Integer
-        Dim stri, strii, stri00, stri000, stri0, stri1, stri2, buf0, nn, a, b, c, d, e, kk, tatemizo As Integer
+        Dim i, i0, i1 As Integer
+        Dim stri, stri00, stri000, stri0, stri1, stri2, buf0, nn, a, b, d, tatemizo As Integer
         Dim stx, sty As String
         ' An empty st draws nothing. Nothing also takes this exit, because VB compares Nothing as
         ' equal to "".

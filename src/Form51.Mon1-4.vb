@@ -540,7 +540,7 @@ Partial Public Class Form51
         syoki()
         miti(1) = 1
         g.FillRectangle(Brushes.White, 0, 0, 600, 610)       '余分な四角形を消す
-        monst(0) = "次の計算をしなさい。" : Dim a, b, c, d, e As Integer
+        monst(0) = "次の計算をしなさい。" : Dim a, b, c As Integer
         Dim s1, s2, s4, s5 As String : s1 = "" : s2 = "" : s4 = "" : s5 = ""
 
         For i As Integer = 1 To 10

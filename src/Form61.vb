@@ -148,9 +148,9 @@ Public Class Form61
     ''' pixels. For su = 25 that is 50 units or 675 px; for su = 15 it is 30 units or 405 px.
     ''' </summary>
     Sub Gyou2(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
-        Dim moji, gyou, sa, sa2, aa, bb, a2, a3, a4, hh, ss, mlen, mlen2 As Integer
+        Dim moji, gyou, sa, sa2, aa, a2, a3, a4, hh, ss, mlen, mlen2 As Integer
         Dim rootx, rootlen As Integer
-        Dim staa, stbb, stcc, stdd As String
+        Dim staa, stbb As String
         If st = "" Then Exit Sub
         Dim bmp1 As New Bitmap(50, 100)
         Dim g1 As Graphics = Graphics.FromImage(bmp1)
@@ -558,8 +558,8 @@ Public Class Form61
     ''' fraction branch pads st with more spaces.
     ''' </summary>
     Sub Gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
-        Dim moji, gyou, sa, sa2, aa, bb, a2, a3, a4, hh, ss, mlen, mlen2 As Integer
-        Dim staa, stbb, stcc, stdd As String
+        Dim moji, gyou, sa, sa2, aa, a2, a3, a4, hh, ss, mlen, mlen2 As Integer
+        Dim staa, stbb As String
         Dim bmp1 As New Bitmap(50, 100)
         Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
@@ -965,16 +965,14 @@ Public Class Form61
     ''' and b = -3: x-3=1, then x-3+3=1+3, x=1+3, x=4.
     ''' </summary>
     Sub Mon1()
-        Dim i, a As Integer
-        Dim num1, num2, num21, st1a, kei As Integer
-        Dim num11, num12, st11a, st1aa, kota1, ss, st4aa As String
-        Dim bb, cc, dd As Integer
-        Dim num22, st21a, sta, stc As String
+        Dim i As Integer
+        Dim num1, num2, num21 As Integer
+        Dim num11, num12, st11a, ss As String
+        Dim num22 As String
         Dim num1s As String
 
-        Dim numa, numb As String
-        Dim num, numja, numjb, numja2, numjb2, numj As Integer
-        Dim numka, numkb, numkc, stkj As String
+        Dim numa As String
+        Dim num As Integer
         Dim num2i, st2ai As String
 
         syoki()
@@ -1107,9 +1105,8 @@ Public Class Form61
         st3 = "" : st4 = ""
         For i = 1 To 10
 
-            Dim num52, num, numja, numjb, numja2, numjb2, numj As Integer
-            Dim numa, numb As String
-            Dim numka, numkb, numkc, stkj As String
+            Dim num As Integer
+            Dim numa As String
 
             num = rnd.Next(0, 11)
             If num >= 0 And num <= 7 Then
@@ -1230,12 +1227,10 @@ Public Class Form61
     Sub Mon3()
         Dim i, num1b, num1aa, num1aaa, num1, num2, num3 As Integer
         Dim num1a, num11, num12, num2a, st11a As String
-        Dim aa, aa2, aa3, zz, bb As String
+        Dim aa, zz, bb As String
         Dim num13 As String
-        Dim num, numja, numjb, numja2, numjb2, numj As Integer
-        Dim numa, numb As String
-        Dim numka, numkb, numkc, stkj As String
-        Dim num2i As String
+        Dim num As Integer
+        Dim numa As String
 
         syoki()
         miti(1) = 3
@@ -1369,16 +1364,15 @@ Public Class Form61
     ''' follows the current culture.
     ''' </summary>
     Sub mon4()
-        Dim i, i2, xx As Integer
-        Dim num4, num5, num, num1b, num1aa, num1aaa, num58, num59, num1a As Integer
-        Dim num6, stcc, num51, num52, num55 As String
+        Dim i, i2 As Integer
+        Dim num, num58, num59, num1a As Integer
+        Dim num6, num51, num52, num55 As String
         Dim num1 As Integer
-        Dim num2, num21, num22 As Integer
-        Dim st2, st21, num23 As String
+        Dim num2 As Integer
+        Dim num23 As String
 
-        Dim numa, numb As String
+        Dim numa As String
 
-        Dim numka, numkb, numkc, stkj As String
 
 
         syoki()
@@ -1477,12 +1471,11 @@ Public Class Form61
         Dim i, num2, num3, num31, num32 As Integer
         Dim num21, num11, num41 As String
         Dim num1, num4 As Integer
-        Dim num12, num1a, st21, num5 As String
-        Dim num6, num7, bai, bai2 As Integer
-        Dim num, numja, numjb, numja2, numjb2, numj As Integer
-        Dim numa, numb As String
+        Dim num12, num5 As String
+        Dim bai As Integer
+        Dim num As Integer
+        Dim numa As String
 
-        Dim numka, numkb, numkc, stkj As String
 
         syoki()
         miti(1) = 3
@@ -1634,11 +1627,9 @@ Public Class Form61
     Sub Mon6()
         Dim i, num, num1, num2, num3, num4, num3b, bai As Integer
 
-        Dim num1a, st21, num1b, num1c, num2b As String
-        Dim num5, num6, num3i As String
-        Dim numja, numjb, numja2, numjb2, numj As Integer
-        Dim numa, numb As String
-        Dim numka, numkb, numkc, stkj As String
+        Dim num1a, num1b, num1c, num2b As String
+        Dim num3i As String
+        Dim numa As String
 
         syoki()
         miti(1) = 3
@@ -1771,15 +1762,14 @@ Public Class Form61
     ''' then give the answer.
     ''' </summary>
     Sub Mon7()
-        Dim i, i2, xx As Integer
-        Dim num, num4, num5, num6, szz1 As Integer
-        Dim num51, num52, num8, num9, num1b, num1aa, num1aaa As Integer
+        Dim i As Integer
+        Dim num, num4, num5 As Integer
+        Dim num51, num52 As Integer
 
-        Dim num6a, st22, num6b, num6c, stc, num8zz As String
-        Dim num10 As Integer
+        Dim num6a, st22, num6c, stc As String
 
-        Dim numa, numb As String
-        Dim numka, numkb, numkc, stkj As String
+        Dim numa As String
+        Dim numkc As String
 
         syoki()
         miti(1) = 3
@@ -1880,14 +1870,12 @@ Public Class Form61
     ''' Builds problems ax = bx + c, where c = (a - b) * answer.
     ''' </summary>
     Sub Mon8()
-        Dim i, i2, xx As Integer
-        Dim num, num1b, num1aa, num1aaa As Integer
-        Dim stc, numkc, numkb, szz1, kota, num8, num52, num8zz, num51zz, num6a As String
+        Dim i As Integer
+        Dim stc, numkc, numkb, num8, num52, num8zz, num51zz, num6a As String
         Dim num13 As Integer
-        Dim num4, num42, num5, num6, num7, num51 As Integer
-        Dim num41, numka As String
-        Dim numa, numb As String
-        Dim numkj, numkk, numkl, stkj As String
+        Dim num42, num5, num6, num51 As Integer
+        Dim numka As String
+        Dim numa As String
 
         syoki()
         miti(1) = 3
@@ -2018,13 +2006,12 @@ Public Class Form61
     ''' Example a = 4, b = 1, d = -3, answer 2: 4x-3=x+3, then 4x-x=3+3, 3x=6, x=2.
     ''' </summary>
     Sub Mon9()
-        Dim i, i2, xx As Integer
-        Dim num, num1b, num1aa, num1aaa, num41, num42, num33, num33a, num51 As Integer
-        Dim num16, stc, szz1, num52, num8zz, num8 As String
-        Dim num1, num2, num3, num4, num5 As Integer
+        Dim i As Integer
+        Dim num, num42 As Integer
+        Dim num16, stc, num52, num8zz, num8 As String
+        Dim num2, num3, num4, num5 As Integer
         Dim num14, num11, num12, num13 As String
-        Dim numa, numb As String
-        Dim numkj, numkk, numkl, stkj As String
+        Dim numa As String
 
         syoki()
         miti(1) = 3
@@ -2169,16 +2156,16 @@ Public Class Form61
     ''' Builds problems ax + b = cx + d whose answer, (d - b)/(a - c), may be a fraction.
     ''' </summary>
     Sub Mon10()
-        Dim i, i2, xx, num As Integer
-        Dim num61, num4, num6, num7, num8, num9, num10 As Integer
-        Dim num1b, num1aa, num1aaa As Integer
-        Dim num11, kblen1, kblen2, num62, stcc1a, num7a, num62a, numk As String
+        Dim i, i2, num As Integer
+        Dim num6, num8 As Integer
+        Dim num1b As Integer
+        Dim num11, num62, stcc1a, num7a, num62a, numk As String
 
         Dim num1, num2, num3, num5 As Integer
-        Dim num12, num13, num15, numkk, numkl, numkm, stkk, stkl, sthh, num65, num66 As String
+        Dim num12, num13, num15, num65, num66 As String
 
         Dim numa, numb As String
-        Dim numka, numkb, numkc As String
+        Dim numka As String
 
         syoki()
         miti(1) = 3

@@ -6,10 +6,10 @@ Partial Public Class Form71
     ''' </summary>
     Public Sub Gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
         Dim cx As Integer, xx1 As Integer, kyori As Integer, i As Integer
-        Dim su2 As Integer, su3 As Integer, su4 As Integer, u As Integer, c As Integer
+        Dim su2 As Integer, u As Integer
         Dim keta As Integer, keta2 As Integer, keta3 As Integer, xx2 As Integer, tempx As Integer
-        Dim su5 As Integer, hh As Integer, ku() As Integer, hh2 As Integer, j As Integer, k As Integer, L As Integer
-        Dim h As Integer, tty As String, tty2 As String, tty3 As String
+        Dim su5 As Integer, hh As Integer, hh2 As Integer, L As Integer
+        Dim h As Integer, tty As String, tty2 As String
         Dim cy As Integer
         Dim ver As Boolean, sasa As Integer
         Dim bmp1 As New Bitmap(50, 100)

@@ -14,7 +14,7 @@ Partial Public Class Form71
         g.FillRectangle(Brushes.White, 0, 0, 600, 610)
         monst(0) = "次の方程式を解きなさい。"  'モンスト（0）に問題文を掲載
 
-        Dim a, b, c, d, e, f, g2, xn, h, i As Integer
+        Dim a, b, c, d, e, f, g2, xn As Integer
         Dim xk, yk, cs, ck, dk As String
         xk = ""
         yk = 22
@@ -37,7 +37,6 @@ Partial Public Class Form71
             ElseIf xn = 10 Then 'ｙ
                 dk = "y"
             End If
-            Dim bs As Integer
 
 
             Do
@@ -580,7 +579,7 @@ Partial Public Class Form71
         g.FillRectangle(Brushes.White, 0, 0, 600, 610)
         monst(0) = "次の方程式を解きなさい。"  'モンスト（0）に問題文を掲載
 
-        Dim a, b, c, d, e, f, g2, xn, h, i, k As Integer
+        Dim a, b, c, d, e, f, g2, xn, h, k As Integer
         Dim xk, yk, cs, ck, dk As String
         xk = ""
         yk = 22
@@ -831,7 +830,7 @@ Partial Public Class Form71
         g.FillRectangle(Brushes.White, 0, 0, 600, 610)
         monst(0) = "次の方程式を解きなさい。"  'モンスト（0）に問題文を掲載
 
-        Dim a, b, c, d, e, f, g2, xn, h, i, k As Integer
+        Dim a, b, c, d, e, f, g2, xn, h, k As Integer
         Dim xk, yk, cs, ck, dk As String
         xk = ""
         yk = 22

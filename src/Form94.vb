@@ -14,11 +14,8 @@ Public Class Form94
         Dim yp As Integer = 0
         Dim tate As Integer = 20
         Dim xx, yy As Integer
-        Dim j As Integer
-        Dim mport1, mport2, ss As String
-        Dim k, n, k2, s, n2 As Integer
         Dim hpf As Boolean = False
-        Dim x2, y2, x, y, intx, hosuu As Integer
+        Dim intx, hosuu As Integer
         xx = 1040
         yy = 20
         ' Copies all 121 entries, which are then read only from this form's arrays. monstkota is

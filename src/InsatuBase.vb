@@ -200,10 +200,10 @@ Public MustInherit Class InsatuBase
 
         Dim nn As Integer
         Dim ver As Boolean = False
-        Dim xp, yp, j, i, n, k, s, n2, k2, sh As Integer
+        Dim xp, yp, j, n, k, s, n2, k2, sh As Integer
         Dim ofs, n3, k3 As Integer
         Dim mport1, mport2 As String
-        Dim ss, ssa, ssa1, ssa2, ssa3, ss1, ss2 As String
+        Dim ss, ssa As String
         Dim xpa, ypa As Integer
         yp = 40
         ' Moves the whole string 12 pixels down. The raised exponents (yy - 12) and fraction
@@ -630,11 +630,10 @@ Public MustInherit Class InsatuBase
 
         Dim nn As Integer
         Dim ver As Boolean = False
-        Dim xp, yp, j, i, n, k, s, n2, k2, sh As Integer
+        Dim xp, yp, j, n, k, s, n2, k2, sh As Integer
         Dim ofs, n3, k3 As Integer
         Dim mport1, mport2 As String
-        Dim ss, ssa, ssa1, ssa2, ssa3, ss1, ss2 As String
-        Dim xpa, ypa As Integer
+        Dim ss, ssa As String
         yp = 40
         yy = yy + 12
         xp = 0
@@ -947,11 +946,10 @@ Public MustInherit Class InsatuBase
 
         Dim nn, x, y, intx As Integer
         Dim ver As Boolean = False
-        Dim xp, yp, j, i, n, k, s, n2, k2, sh As Integer
+        Dim xp, yp, j, n, k, s, n2, k2, sh As Integer
         Dim ofs, n3, k3 As Integer
         Dim mport1, mport2 As String
-        Dim ss, ssa, ssa1, ssa2, ssa3, ss1, ss2 As String
-        Dim xpa, ypa As Integer
+        Dim ss, ssa As String
         yp = 40
         yy = yy + 12
         xp = 0
