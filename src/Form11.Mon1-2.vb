@@ -18,8 +18,6 @@ Partial Public Class Form11
         ' Clears the previous sheet before drawing; the 600x610 area covers all eleven rows.
         g.FillRectangle(Brushes.White, 0, 0, 600, 610)
         Dim su1, su2 As Integer
-        Dim str As String = ""
-        Dim str2 As String = ""
 
 
         monst(0) = "次の計算をしなさい。"
@@ -110,8 +108,6 @@ Partial Public Class Form11
 
         g.FillRectangle(Brushes.White, 0, 0, 600, 610)
         Dim su1, su2, su3, su4, a1, a2, b1, b2, kq, s1, s2, tenn1 As Integer
-        Dim str As String = ""
-        Dim str2 As String = ""
 
 
         monst(0) = "次の計算をしなさい。"

@@ -13,8 +13,6 @@ Partial Public Class Form11
         g.FillRectangle(Brushes.White, 0, 0, 600, 610)
 
         Dim sv1, sv2, gcd, a, b, s, k1, k2, n1, n2, cm, cm2 As Integer
-        Dim mon1 As String = ""
-        Dim mon2 As String = ""
 
         monst(0) = "次の計算をしなさい。"
 

@@ -568,14 +568,14 @@ Partial Public Class Form31
                         monst(i) = s4 & "÷" & s2 & "-" & s3
                         ' d/b is a Double but always whole, so ToString prints it without
                         ' decimals.
-                        mkota(i) = (CDbl(d / b) - (c * c)).ToString
+                        mkota(i) = (d / b - (c * c)).ToString
                         stkota(i) = (d / b).ToString & "-" & (c * c).ToString
                         stkota(i + 10) = mkota(i)
                         stkota(i + 20) = ""
 
                     Else
                         monst(i) = s4 & "÷" & s2 & "+" & s3
-                        mkota(i) = (CDbl(d / b) + (c * c)).ToString
+                        mkota(i) = (d / b + (c * c)).ToString
                         stkota(i) = (d / b).ToString & "+" & (c * c).ToString
                         stkota(i + 10) = mkota(i)
                         stkota(i + 20) = ""

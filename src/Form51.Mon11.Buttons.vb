@@ -348,49 +348,49 @@ Partial Public Class Form51
 
                 hu = Smallbai(gc2, Gb1)
 
-                Select Case CDbl(gc1 * hu) / CDbl(gc2)
+                Select Case gc1 * hu / gc2
                     Case Is < -1
-                        Y3 = (CDbl(gc1 * hu) / CDbl(gc2)).ToString
+                        Y3 = (gc1 * hu / gc2).ToString
                     Case -1
                         Y3 = "-"
                     Case 1
                         Y3 = ""
                     Case Is > 1
-                        Y3 = (CDbl(gc1 * hu) / CDbl(gc2)).ToString
+                        Y3 = (gc1 * hu / gc2).ToString
 
                 End Select
 
-                Select Case CDbl(Ga1 * hu) / CDbl(Gb1)
+                Select Case Ga1 * hu / Gb1
                     Case Is < -1
-                        Y5 = (CDbl(Ga1 * hu) / CDbl(Gb1)).ToString
+                        Y5 = (Ga1 * hu / Gb1).ToString
                     Case -1
                         Y5 = "-"
                     Case 1
                         Y5 = "+"
                     Case Is > 1
-                        Y5 = "+" & (CDbl(Ga1 * hu) / CDbl(Gb1)).ToString
+                        Y5 = "+" & (Ga1 * hu / Gb1).ToString
 
                 End Select
                 ' First worked step: both brackets written over the single denominator hu, each
                 ' multiplier scaled by hu.
                 stkota(c) = "#" & Y3 & "(" & A1 & C1 & ")" & Y5 & "(" & B1 & D1 & ")/" & hu.ToString & "#"
 
-                If CDbl(gc1 * hu) / CDbl(gc2) * Ct1 < 0 Then
-                    Y3 = (CDbl(gc1 * hu) / CDbl(gc2) * At1).ToString & Y1 & (CDbl(gc1 * hu) / CDbl(gc2) * Ct1).ToString
+                If gc1 * hu / gc2 * Ct1 < 0 Then
+                    Y3 = (gc1 * hu / gc2 * At1).ToString & Y1 & (gc1 * hu / gc2 * Ct1).ToString
                 Else
-                    Y3 = (CDbl(gc1 * hu) / CDbl(gc2) * At1).ToString & Y1 & "+" & (CDbl(gc1 * hu) / CDbl(gc2) * Ct1).ToString
+                    Y3 = (gc1 * hu / gc2 * At1).ToString & Y1 & "+" & (gc1 * hu / gc2 * Ct1).ToString
                 End If
 
-                If CDbl(Ga1 * hu) / CDbl(Gb1) * Bt1 < 0 Then
-                    Y5 = (CDbl(Ga1 * hu) / CDbl(Gb1) * Bt1).ToString & Y1
+                If Ga1 * hu / Gb1 * Bt1 < 0 Then
+                    Y5 = (Ga1 * hu / Gb1 * Bt1).ToString & Y1
                 Else
-                    Y5 = "+" & (CDbl(Ga1 * hu) / CDbl(Gb1) * Bt1).ToString & Y1
+                    Y5 = "+" & (Ga1 * hu / Gb1 * Bt1).ToString & Y1
                 End If
 
-                If CDbl(Ga1 * hu) / CDbl(Gb1) * Dt1 < 0 Then
-                    Y5 = Y5 & (CDbl(Ga1 * hu) / CDbl(Gb1) * Dt1).ToString
+                If Ga1 * hu / Gb1 * Dt1 < 0 Then
+                    Y5 = Y5 & (Ga1 * hu / Gb1 * Dt1).ToString
                 Else
-                    Y5 = Y5 & "+" & (CDbl(Ga1 * hu) / CDbl(Gb1) * Dt1).ToString
+                    Y5 = Y5 & "+" & (Ga1 * hu / Gb1 * Dt1).ToString
                 End If
 
                 ' Second worked step: the brackets expanded over hu. It is stored at c+10 so each

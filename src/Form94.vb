@@ -11,10 +11,7 @@ Public Class Form94
     ''' </summary>
     Private Sub Form94_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
-        Dim yp As Integer = 0
-        Dim tate As Integer = 20
         Dim xx, yy As Integer
-        Dim hpf As Boolean = False
         Dim intx, hosuu As Integer
         xx = 1040
         yy = 20

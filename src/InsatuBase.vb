@@ -1,12 +1,14 @@
 Imports System.Drawing.Printing
 ''' <summary>
-''' The size matches PictureBox1 (1310 by 1940). The sheet that is shown and printed is drawn on img
-''' through g, not on this canvas.
 ''' What every print sheet shares: the page (1310 by 1940) drawn on img through g and shown in
 ''' PictureBox1, its fonts, the markup renderers gyou2, gyou23 and GyouIti, 印刷 (Button1) and the
 ''' copy to the clipboard on a click. Form94 and the quiz forms' sheets (MondaiInsatu) inherit it.
 ''' </summary>
 Public MustInherit Class InsatuBase
+    ''' <summary>
+    ''' The size matches PictureBox1 (1310 by 1940). The sheet that is shown and printed is drawn on img
+    ''' through g, not on this canvas.
+    ''' </summary>
     'canvasはサイズが1310*1940! 
     Public canvas As Bitmap = New Bitmap(1310, 1940)
     'このImageオブジェクトに描画するためのGraphicsオブジェクトを取得
@@ -629,7 +631,6 @@ Public MustInherit Class InsatuBase
         Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
         Dim nn As Integer
-        Dim ver As Boolean = False
         Dim xp, yp, j, n, k, s, n2, k2, sh As Integer
         Dim ofs, n3, k3 As Integer
         Dim mport1, mport2 As String
