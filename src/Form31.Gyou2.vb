@@ -6,7 +6,7 @@ Partial Public Class Form31
     ''' the bottom of the loop. g, the fonts and pen1b must be assigned before this is called.
     ''' </summary>
     Public Sub Gyou2(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
-        Dim x As Integer, y As Integer, xw As Integer, yw As Integer, yh As Integer, ir As Integer, ofs As Integer, xi As Integer
+        Dim x As Integer, y As Integer, xw As Integer, sa As Integer, yh As Integer, ir As Integer, ofs As Integer, xi As Integer
         Dim t As Integer, listA As Integer, listB As Integer, listC As Integer, listD As Integer, listE As Integer
         Dim ruiA As String, ruiB As String
         ' Empty text draws nothing.
@@ -23,7 +23,7 @@ Partial Public Class Form31
         yy = yy + 12
 
         xw = 0
-        yw = 0
+        sa = 0
         ' The loop count is fixed from the starting length, but every branch removes characters
         ' from st. Each branch that consumes a span pads st with spaces so that st.Remove(0, 1) at
         ' the bottom never runs on an empty string. The padding spaces are drawn as ordinary
@@ -44,7 +44,7 @@ Partial Public Class Form31
                 Else
                     xw = xw + 15
                 End If
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "$" Then   '下線
                 st = st.Remove(0, 1) + "   "
                 ' A closing $ must follow. Without it, IndexOf returns -1 and Strings.Left throws.
@@ -59,23 +59,23 @@ Partial Public Class Form31
                 g.DrawString(ruiA, fnti, Brushes.Black, xx + xw + 3, yy)
                 ' Each underlined character advances 32 px and counts one unit.
                 xw = xw + ruiA.Length * 32
-                yw = yw + ruiA.Length
+                sa = sa + ruiA.Length
             ElseIf Strings.Left(st, 1) = "Ò" Then       '２乗
                 g.DrawString("2", fntt, Brushes.Black, xx + xw + 3, yy - 12)
                 xw = xw + 12
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ó" Then       '３乗
                 g.DrawString("3", fntt, Brushes.Black, xx + xw + 3, yy - 12)
                 xw = xw + 12
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "~" Then       'レ点
                 g.DrawString("3", fntt, Brushes.Black, xx + xw + 3, yy)
                 xw = xw + 12
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "¡" Then       'レ下
                 g.DrawString("4", fntt, Brushes.Black, xx + xw + 3, yy)
                 xw = xw + 12
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Í" Then       '（
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("(", fnt, Brushes.Black, -7, 0)
@@ -85,26 +85,26 @@ Partial Public Class Form31
                 g.DrawImage(bmp1, xx + xw + 5, yy - 12, 50, 200)
 
                 xw = xw + 11
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ì" Then       '）
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString(")", fnt, Brushes.Black, -4, 0)
                 g.DrawImage(bmp1, xx + xw + 3, yy - 12, 50, 200)
                 xw = xw + 14 - 5 + 3
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ú" Then       '｛
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("{", fnt, Brushes.Black, -7, 0)
                 g.DrawImage(bmp1, xx + xw + 5, yy - 12, 50, 200)
 
                 xw = xw + 11
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ù" Then       '｝
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("}", fnt, Brushes.Black, -4, 0)
                 g.DrawImage(bmp1, xx + xw + 3, yy - 12, 50, 200)
                 xw = xw + 14 - 5 + 3
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "&" Then       'ルート
                 st = st.Remove(0, 1) + "   "
                 ir = st.IndexOf("&")
@@ -128,19 +128,19 @@ Partial Public Class Form31
                         Else
                             xw = xw + 15
                         End If
-                        yw = yw + 1
+                        sa = sa + 1
                     ElseIf Strings.Left(ruiA, 1) = "^" Then       '２乗
                         g.DrawString("2", fntt, Brushes.Black, xx + xw + 3, yy)
                         xw = xw + 12
-                        yw = yw + 1
+                        sa = sa + 1
                     Else
                         g.DrawString(Strings.Left(ruiA, 1), fnt, Brushes.Black, xx + xw, yy)
                         If Strings.Left(ruiA, 1) >= "(" And Strings.Left(ruiA, x) < ":" Then    '半角記号
                             xw = xw + 14
-                            yw = yw + 1
+                            sa = sa + 1
                         Else
                             xw = xw + 28
-                            yw = yw + 1
+                            sa = sa + 1
                         End If
                     End If
 
@@ -160,7 +160,7 @@ Partial Public Class Form31
                 st = st.Remove(0, ir) + ruiB
                 g.DrawString(ruiA, fnt, Brushes.Black, xx + xw + 3, yy)
                 xw = xw + ruiA.Length * 16
-                yw = yw + ruiA.Length
+                sa = sa + ruiA.Length
             ElseIf Strings.Left(st, 1) = "¢" Then       'ふりがな（¢）
                 st = st.Remove(0, 1) + "   "
                 ir = st.IndexOf("¢")
@@ -179,24 +179,24 @@ Partial Public Class Form31
                     g.DrawArc(pen1b, xx + xw + 8, yy - 2, 36, 10, 185, 170)
                 End If
                 xw = xw + ruiA.Length * 16
-                yw = yw + ruiA.Length
+                sa = sa + ruiA.Length
             ElseIf Strings.Left(st, 1) = "Æ" Then       '±
                 g.DrawString("+", fnt, Brushes.Black, xx + xw + 3, yy - 2)
                 g.DrawString("-", fnt, Brushes.Black, xx + xw + 3, yy + 8)
                 xw = xw + 17
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "^" Then       '２乗
                 g.DrawString("2", fntt, Brushes.Black, xx + xw + 3, yy)
                 xw = xw + 12
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ò" Then       '２乗
                 g.DrawString("2", fntt, Brushes.Black, xx + xw + 3, yy - 12)
                 xw = xw + 12
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ó" Then       '３乗
                 g.DrawString("3", fntt, Brushes.Black, xx + xw + 3, yy - 12)
                 xw = xw + 12
-                yw = yw + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "#" Then       '分数
                 ' After the marker is removed, padding is added at each split so the later
                 ' removals cannot empty st.
@@ -214,11 +214,11 @@ Partial Public Class Form31
                 If ruiA = "0" Then
                     g.DrawString("0", fnt, Brushes.Black, xx + xw, yy)
                     xw = xw + 15
-                    yw = yw + 1
+                    sa = sa + 1
                 ElseIf ruiB = "1" Then
                     g.DrawString(ruiA, fnt, Brushes.Black, xx + xw, yy)
                     xw = xw + ruiA.Length * 15
-                    yw = yw + ruiA.ToString.Length
+                    sa = sa + ruiA.ToString.Length
                 Else
                     If ruiA.ToString.Length < ruiB.ToString.Length Then
 
@@ -306,7 +306,7 @@ Partial Public Class Form31
                         g.DrawLine(pen1b, xx + xw + 5, yy + 18 + 7 - 12, xx + xw + t + 13, yy + 18 + 7 - 12)
 
                         xw = xw + t + 7 + 5
-                        yw = yw + ruiB.ToString.Length + 1
+                        sa = sa + ruiB.ToString.Length + 1
                     Else
                         ofs = (ruiA.ToString.Length - ruiB.ToString.Length) * 7
                         xi = xx + xw + 5
@@ -391,7 +391,7 @@ Partial Public Class Form31
                         g.DrawLine(pen1b, xx + xw + 5, yy + 18 + 7 - 12, xx + xw + t + 7 + listC, yy + 18 + 7 - 12)
 
                         xw = xw + t + 7 + 5 + listC - 5
-                        yw = yw + ruiA.ToString.Length + 1
+                        sa = sa + ruiA.ToString.Length + 1
                     End If
                 End If
             Else
@@ -400,20 +400,20 @@ Partial Public Class Form31
                 ' advances 28 px and two units, except ° at 12 px.
                 If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                     xw = xw + 14
-                    yw = yw + 1
+                    sa = sa + 1
                 Else
                     If Strings.Left(st, 1) = "°" Then
                         xw = xw + 12
                     Else
                         xw = xw + 28
                     End If
-                    yw = yw + 2
+                    sa = sa + 2
                 End If
             End If
 
             ' Wraps when the unit count reaches su * 2 or the pixel width passes 27 * su. With su
             ' = 20, that is at 40 units or past 540 px.
-            If yw >= su * 2 Or xw > 27 * su Then
+            If sa >= su * 2 Or xw > 27 * su Then
                 ' A following 。，, or ｡ is drawn at the end of this line rather than starting the
                 ' next one. The current character is removed here and the mark is removed at the
                 ' bottom of the loop. The added space keeps st the same length.
@@ -423,7 +423,7 @@ Partial Public Class Form31
                     st = st.Remove(0, 1)
                 End If
                 ir = xw
-                yw = 0
+                sa = 0
                 yy = yy + yh
                 xw = 0
             End If

@@ -4,8 +4,8 @@ Partial Public Class Form51
     Public Sub Gyou2(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
         ' Gyou2 draws st starting at (xx, yy). It reads inline codes one character at a time and
         ' wraps after about su full-width characters. sx is the x offset on the current line, and
-        ' sy counts the width units placed on it.
-        Dim sx, sy, changyou As Integer
+        ' sa counts the width units placed on it.
+        Dim sx, sa, changyou As Integer
         Dim i, i0, i1 As Integer
         Dim stri, stri00, stri000, stri0, stri1, stri2, buf0, nn, a, b, d, tatemizo As Integer
         Dim stx, sty As String
@@ -26,12 +26,12 @@ Partial Public Class Form51
         ' top rows at or below the caller's yy.
         yy = yy + 12
         sx = 0
-        sy = 0
+        sa = 0
         ' The pass count is fixed from st.Length when the loop starts, and each pass removes at
         ' least one character at the end of the loop. Segment codes use up several characters in
         ' one pass, so they append blanks. This keeps st longer than the passes left, since
         ' Remove(0, 1) on an empty string throws. The extra blanks are drawn later as spaces and
-        ' still advance sx and sy.
+        ' still advance sx and sa.
         For i = 1 To st.Length
 
             ' Þ and Ý only switch ver, and ver is read only when drawing the bottom row of a
@@ -51,7 +51,7 @@ Partial Public Class Form51
                         Else
                             sx = sx + 15
                         End If
-                        sy = sy + 1
+                        sa = sa + 1
                     Else
                         If Strings.Left(st, 1) = "$" Then
                             ' The text between the two "$" markers is drawn as one run in fnti. If
@@ -68,31 +68,31 @@ Partial Public Class Form51
                             st = st.Remove(0, buf0) + sty
                             g.DrawString(stx, fnti, Brushes.Black, xx + sx + 3, yy)
                             ' Runs in fnti advance 32 px per character, so "ab" moves sx by 64 and
-                            ' sy by 2.
+                            ' sa by 2.
                             sx = sx + stx.Length * 32
-                            sy = sy + stx.Length
+                            sa = sa + stx.Length
                         Else
                             If Strings.Left(st, 1) = "Ò" Then
                                 ' Ò and Ó draw a raised 2 or 3 at yy - 12. The ~ and ¡ codes below
                                 ' draw a 3 and a 4 at the text baseline yy. Each takes 12 px.
                                 g.DrawString("2", fntt, Brushes.Black, xx + sx + 3, yy - 12)
                                 sx = sx + 12
-                                sy = sy + 1
+                                sa = sa + 1
                             Else
                                 If Strings.Left(st, 1) = "Ó" Then
                                     g.DrawString("3", fntt, Brushes.Black, xx + sx + 3, yy - 12)
                                     sx = sx + 12
-                                    sy = sy + 1
+                                    sa = sa + 1
                                 Else
                                     If Strings.Left(st, 1) = "~" Then
                                         g.DrawString("3", fntt, Brushes.Black, xx + sx + 3, yy)  ''立方
                                         sx = sx + 12
-                                        sy = sy + 1
+                                        sa = sa + 1
                                     Else
                                         If Strings.Left(st, 1) = "¡" Then
                                             g.DrawString("4", fntt, Brushes.Black, xx + sx + 3, yy)
                                             sx = sx + 12
-                                            sy = sy + 1
+                                            sa = sa + 1
                                         Else
 
                                             If Strings.Left(st, 1) = "Í" Then
@@ -100,7 +100,7 @@ Partial Public Class Form51
                                                 g1.DrawString("(", fnt, Brushes.Black, -7, 0)
                                                 g.DrawImage(bmp1, xx + sx + 5, yy - 12, 50, 200)
                                                 sx = sx + 11
-                                                sy = sy + 1
+                                                sa = sa + 1
                                             Else
                                                 If Strings.Left(st, 1) = "Ì" Then
                                                     g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
@@ -109,21 +109,21 @@ Partial Public Class Form51
                                                     ' Opening brackets advance 11 px, and closing ones
                                                     ' advance 14 - 5 + 3 = 12 px.
                                                     sx = sx + 14 - 5 + 3
-                                                    sy = sy + 1
+                                                    sa = sa + 1
                                                 Else
                                                     If Strings.Left(st, 1) = "Ú" Then
                                                         g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                                         g1.DrawString("{", fnt, Brushes.Black, -7, 0)
                                                         g.DrawImage(bmp1, xx + sx + 5, yy - 12, 50, 200)
                                                         sx = sx + 11
-                                                        sy = sy + 1
+                                                        sa = sa + 1
                                                     Else
                                                         If Strings.Left(st, 1) = "Ù" Then
                                                             g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                                                             g1.DrawString("}", fnt, Brushes.Black, -4, 0)
                                                             g.DrawImage(bmp1, xx + sx + 3, yy - 12, 50, 200)
                                                             sx = sx + 14 - 5 + 3
-                                                            sy = sy + 1
+                                                            sa = sa + 1
                                                         Else
                                                             If Strings.Left(st, 1) = "&" Then  ''√
                                                                 ' "&...&" draws a √, then the enclosed characters,
@@ -153,20 +153,20 @@ Partial Public Class Form51
                                                                         Else
                                                                             sx = sx + 15
                                                                         End If
-                                                                        sy = sy + 1
+                                                                        sa = sa + 1
                                                                     Else
                                                                         If Strings.Left(stx, 1) = "^" Then
                                                                             g.DrawString("2", fntt, Brushes.Black, xx + sx + 3, yy)
                                                                             sx = sx + 12
-                                                                            sy = sy + 1
+                                                                            sa = sa + 1
                                                                         Else
                                                                             g.DrawString(Strings.Left(stx, 1), fnt, Brushes.Black, xx + sx, yy)
                                                                             If Strings.Left(stx, 1) >= "(" And Strings.Left(stx, i) < ":" Then
                                                                                 sx = sx + 14
-                                                                                sy = sy + 1
+                                                                                sa = sa + 1
                                                                             Else
                                                                                 sx = sx + 28
-                                                                                sy = sy + 1
+                                                                                sa = sa + 1
                                                                             End If
                                                                         End If
                                                                     End If
@@ -190,7 +190,7 @@ Partial Public Class Form51
                                                                     st = st.Remove(0, buf0) + sty
                                                                     g.DrawString(stx, fnt, Brushes.Black, xx + sx + 3, yy)
                                                                     sx = sx + stx.Length * 16
-                                                                    sy = sy + stx.Length
+                                                                    sa = sa + stx.Length
                                                                 Else
                                                                     If Strings.Left(st, 1) = "¢" Then  ''【】
                                                                         ' "¢...¢" draws the enclosed run with an arc over
@@ -213,7 +213,7 @@ Partial Public Class Form51
                                                                             g.DrawArc(pen1b, xx + sx + 8, yy - 2, 36, 10, 185, 170)
                                                                         End If
                                                                         sx = sx + stx.Length * 16
-                                                                        sy = sy + stx.Length
+                                                                        sa = sa + stx.Length
                                                                     Else
                                                                         If Strings.Left(st, 1) = "Æ" Then  ''±
                                                                             ' The plus and minus are stacked 10 px apart in a 17
@@ -221,24 +221,24 @@ Partial Public Class Form51
                                                                             g.DrawString("+", fnt, Brushes.Black, xx + sx + 3, yy - 2)
                                                                             g.DrawString("-", fnt, Brushes.Black, xx + sx + 3, yy + 8)
                                                                             sx = sx + 17
-                                                                            sy = sy + 1
+                                                                            sa = sa + 1
                                                                         Else
                                                                             ' At the top level, "^" draws its 2 at the baseline,
                                                                             ' not raised.
                                                                             If Strings.Left(st, 1) = "^" Then
                                                                                 g.DrawString("2", fntt, Brushes.Black, xx + sx + 3, yy)
                                                                                 sx = sx + 12
-                                                                                sy = sy + 1
+                                                                                sa = sa + 1
                                                                             Else
                                                                                 If Strings.Left(st, 1) = "Ò" Then
                                                                                     g.DrawString("2", fntt, Brushes.Black, xx + sx + 3, yy - 12)
                                                                                     sx = sx + 12
-                                                                                    sy = sy + 1
+                                                                                    sa = sa + 1
                                                                                 Else
                                                                                     If Strings.Left(st, 1) = "Ó" Then
                                                                                         g.DrawString("3", fntt, Brushes.Black, xx + sx + 3, yy - 12)
                                                                                         sx = sx + 12
-                                                                                        sy = sy + 1
+                                                                                        sa = sa + 1
                                                                                     Else
                                                                                         If Strings.Left(st, 1) = "#" Then
                                                                                             ' In the fraction code "#top/bottom#", stx is the
@@ -263,7 +263,7 @@ Partial Public Class Form51
 
                                                                                                 g.DrawString("0", fnt, Brushes.Black, xx + sx, yy)  ''分母
                                                                                                 sx = sx + 15
-                                                                                                sy = sy + 1
+                                                                                                sa = sa + 1
                                                                                             Else
 
                                                                                                 ' A bottom of "1" prints the top inline as an
@@ -273,7 +273,7 @@ Partial Public Class Form51
                                                                                                     '仮分数
                                                                                                     g.DrawString(stx, fnt, Brushes.Black, xx + sx, yy)  ''分母
                                                                                                     sx = sx + stx.Length * 15
-                                                                                                    sy = sy + stx.ToString.Length
+                                                                                                    sa = sa + stx.ToString.Length
                                                                                                 Else
                                                                                                     ''帯分数
                                                                                                     If stx.ToString.Length < sty.ToString.Length Then
@@ -384,7 +384,7 @@ Partial Public Class Form51
                                                                                                         sx = sx + d + 7 + 5
                                                                                                         ' A stacked fraction counts as its longer row plus
                                                                                                         ' one toward the wrap limit.
-                                                                                                        sy = sy + sty.ToString.Length + 1
+                                                                                                        sa = sa + sty.ToString.Length + 1
                                                                                                     Else
                                                                                                         '－
                                                                                                         stri = (stx.ToString.Length - sty.ToString.Length) * 7
@@ -477,7 +477,7 @@ Partial Public Class Form51
                                                                                                         d = stx.ToString.Length * 14 + 5
                                                                                                         g.DrawLine(pen1b, xx + sx + 5, 25 + yy - 12, xx + sx + d + 7 + stri1, 25 + yy - 12)
                                                                                                         sx = sx + d + 7 + 5 + stri1 - 5
-                                                                                                        sy = sy + stx.ToString.Length + 1
+                                                                                                        sa = sa + stx.ToString.Length + 1
                                                                                                     End If
                                                                                                 End If
                                                                                             End If
@@ -489,14 +489,14 @@ Partial Public Class Form51
                                                                                             ' except for ° at 12 px.
                                                                                             If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then ''半角か全角かの判定
                                                                                                 sx = sx + 14 ''半角時文字間隔
-                                                                                                sy = sy + 1
+                                                                                                sa = sa + 1
                                                                                             Else
                                                                                                 If Strings.Left(st, 1) = "°" Then
                                                                                                     sx = sx + 12
                                                                                                 Else
                                                                                                     sx = sx + 28 ''全角時文字間隔
                                                                                                 End If
-                                                                                                sy = sy + 2
+                                                                                                sa = sa + 2
                                                                                             End If
                                                                                         End If
                                                                                     End If
@@ -519,10 +519,10 @@ Partial Public Class Form51
                 End If
             End If ''文字表示
             ' Wrapping is checked after a character is drawn, so the character that crosses the
-            ' limit stays on the current line. sy counts half-width units, with full-width
+            ' limit stays on the current line. sa counts half-width units, with full-width
             ' characters adding 2. With su = 20 the line breaks at 40 units or once sx passes 540
             ' px.
-            If sy >= su * 2 Or sx > 27 * su Then ''行末
+            If sa >= su * 2 Or sx > 27 * su Then ''行末
                 ' The current character is still at position 1, so position 2 is the next one. A
                 ' following period or comma is drawn at the end of this line instead of starting
                 ' the next one.
@@ -535,8 +535,8 @@ Partial Public Class Form51
                     st = st.Remove(0, 1)
                 End If
                 i0 = sx
-                sy = 0
-                ' Each wrap moves down 40 px and resets sx and sy. The 12 px baseline offset is
+                sa = 0
+                ' Each wrap moves down 40 px and resets sx and sa. The 12 px baseline offset is
                 ' applied only once, at the start.
                 yy = yy + changyou
                 sx = 0

@@ -1,11 +1,11 @@
 Partial Public Class Form71
     ''' <summary>
     ''' Draws st starting at (xx, yy) on g, using the class fonts and pen1b, which must already be
-    ''' set. A line wraps once zzyy reaches su*2 half-width units or zxx passes 27*su px. For
+    ''' set. A line wraps once sa reaches su*2 half-width units or zxx passes 27*su px. For
     ''' example, su = 20 wraps at 40 units or past 540 px.
     ''' </summary>
     Sub Gyou2(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
-        Dim zzyy As Integer, zyy As Integer, zxx As Integer
+        Dim sa As Integer, zyy As Integer, zxx As Integer
         Dim kai As Integer
 
         Dim txt1 As String, txt2 As String, btx As String
@@ -39,7 +39,7 @@ Partial Public Class Form71
         ' superscripts, so they stay at or below the given yy.
         yy = 12 + yy        '最初の設定
         zxx = 0
-        zzyy = 0
+        sa = 0
 
         ' The loop count is fixed from the starting length, and every pass removes one character
         ' at the end. Branches that consume a whole marked span pad st with spaces so it never
@@ -60,7 +60,7 @@ Partial Public Class Form71
                 Else
                     zxx = zxx + 15
                 End If
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "$" Then
                 ' A closing $ is required. Without it IndexOf returns -1 and Strings.Left throws.
                 st = st.Remove(0, 1) + "   "
@@ -75,24 +75,24 @@ Partial Public Class Form71
                 ' fnti text advances 32 px per character. Reading-aid and wavy-underlined text
                 ' advance 16 px.
                 zxx = zxx + txt1.Length * 32
-                zzyy = zzyy + txt1.Length
+                sa = sa + txt1.Length
             ElseIf Strings.Left(st, 1) = "Ò" Then
                 ' Ò and Ó draw a small 2 or 3 raised to yy-12, while ~, ¡ and ^ draw at yy itself.
                 g.DrawString("2", fntt, Brushes.Black, xx + zxx + 3, yy - 12)
                 zxx = zxx + 12
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ó" Then
                 g.DrawString("3", fntt, Brushes.Black, xx + zxx + 3, yy - 12)
                 zxx = zxx + 12
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "~" Then
                 g.DrawString("3", fntt, Brushes.Black, xx + zxx + 3, yy)
                 zxx = zxx + 12
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "¡" Then
                 g.DrawString("4", fntt, Brushes.Black, xx + zxx + 3, yy)
                 zxx = zxx + 12
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Í" Then
                 ' The bitmap is reused, so it must be cleared before each bracket or the previous
                 ' glyph would show through.
@@ -101,14 +101,14 @@ Partial Public Class Form71
                 g.DrawImage(bmp1, xx + zxx + 5, yy - 12, 50, 200)
                 '丸括弧の符号は上の線が必要で、ほかに大きくなる
                 zxx = zxx + 11
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ì" Then
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString(")", fnt, Brushes.Black, -4, 0)
                 g.DrawImage(bmp1, xx + zxx + 3, yy - 12, 50, 200)
                 '丸括弧の符号は上の線が必要で、ほかに大きくなる
                 zxx = zxx + (14 - 5) + 3
-                zzyy = zzyy + 1
+                sa = sa + 1
 
             ElseIf Strings.Left(st, 1) = "Ú" Then
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
@@ -116,14 +116,14 @@ Partial Public Class Form71
                 g.DrawImage(bmp1, xx + zxx + 5, yy - 12, 50, 200)
 
                 zxx = zxx + 11
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ù" Then
 
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("}", fnt, Brushes.Black, -4, 0)
                 g.DrawImage(bmp1, xx + zxx + 3, yy - 12, 50, 200)
                 zxx = zxx + 14 - 5 + 3
-                zzyy = zzyy + 1
+                sa = sa + 1
 
             ElseIf Strings.Left(st, 1) = "&" Then   '文字として&ルートを使うとき
                 st = st.Remove(0, 1) + "   "
@@ -147,19 +147,19 @@ Partial Public Class Form71
                         Else
                             zxx = zxx + 15
                         End If
-                        zzyy = zzyy + 1
+                        sa = sa + 1
                     ElseIf Strings.Left(txt1, 1) = "^" Then 'もし^のときは、bbがすでにある
                         g.DrawString("2", fntt, Brushes.Black, xx + zxx + 3, yy)
                         zxx = zxx + 12
-                        zzyy = zzyy + 1
+                        sa = sa + 1
                     Else
                         g.DrawString(Strings.Left(txt1, 1), fnt, Brushes.Black, xx + zxx, yy)
                         If Strings.Left(txt1, 1) >= "(" And Strings.Left(txt1, zz111) < ":" Then   '一文字の符号のとき
                             zxx = zxx + 14
-                            zzyy = zzyy + 1
+                            sa = sa + 1
                         Else
                             zxx = zxx + 28
-                            zzyy = zzyy + 1
+                            sa = sa + 1
                         End If
                     End If
                     txt1 = txt1.Remove(0, 1)
@@ -180,7 +180,7 @@ Partial Public Class Form71
                 g.DrawString(txt1, fnt, Brushes.Black, xx + zxx + 3, yy)
 
                 zxx = zxx + txt1.Length * 16
-                zzyy = zzyy + txt1.Length
+                sa = sa + txt1.Length
             ElseIf Strings.Left(st, 1) = "¢" Then  ' 次の文字の下に波線をひく
                 st = st.Remove(0, 1) + "   "
                 gg4 = st.IndexOf("¢")
@@ -201,24 +201,24 @@ Partial Public Class Form71
                 End If
 
                 zxx = zxx + txt1.Length * 16
-                zzyy = zzyy + txt1.Length
+                sa = sa + txt1.Length
             ElseIf Strings.Left(st, 1) = "Æ" Then  'プラスマイナス
                 g.DrawString("+", fnt, Brushes.Black, xx + zxx + 3, yy - 2)
                 g.DrawString("-", fnt, Brushes.Black, xx + zxx + 3, yy + 8)
                 zxx = zxx + 17
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "^" Then
                 g.DrawString("2", fntt, Brushes.Black, xx + zxx + 3, yy)
                 zxx = zxx + 12
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ò" Then
                 g.DrawString("2", fntt, Brushes.Black, xx + zxx + 3, yy - 12)
                 zxx = zxx + 12
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ó" Then
                 g.DrawString("3", fntt, Brushes.Black, xx + zxx + 3, yy - 12)
                 zxx = zxx + 12
-                zzyy = zzyy + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "#" Then '文字を二段に重ねるとき。/は上下の区切り。
 
                 st = st.Remove(0, 1) + "  "
@@ -239,11 +239,11 @@ Partial Public Class Form71
                 If txt1 = "0" Then
                     g.DrawString("0", fnt, Brushes.Black, xx + zxx, yy)
                     zxx = zxx + 15
-                    zzyy = zzyy + 1
+                    sa = sa + 1
                 ElseIf txt2 = "1" Then
                     g.DrawString(txt1, fnt, Brushes.Black, xx + zxx, yy)
                     zxx = zxx + txt1.Length * 15
-                    zzyy = zzyy + txt1.ToString.Length
+                    sa = sa + txt1.ToString.Length
                 Else
                     If txt1.ToString.Length < txt2.ToString.Length Then
 
@@ -327,7 +327,7 @@ Partial Public Class Form71
                         hanko = txt2.ToString.Length * 13 + 5
                         g.DrawLine(pen1b, xx + zxx + 5, 25 + yy - 12, xx + zxx + hanko + 13, 25 + yy - 12)
                         zxx = zxx + hanko + 7 + 5
-                        zzyy = zzyy + txt2.ToString.Length + 1
+                        sa = sa + txt2.ToString.Length + 1
                     Else '1段目が長いとき
 
                         gg3 = (txt1.ToString.Length - txt2.ToString.Length) * 7
@@ -411,7 +411,7 @@ Partial Public Class Form71
                         g.DrawLine(pen1b, xx + zxx + 5, 25 + yy - 12, xx + zxx + hanko + 7 + aa, 25 + yy - 12)
 
                         zxx = zxx + hanko + 7 + 5 + aa - 5
-                        zzyy = zzyy + txt1.ToString.Length + 1
+                        sa = sa + txt1.ToString.Length + 1
                     End If
 
                 End If
@@ -421,14 +421,14 @@ Partial Public Class Form71
                 ' unit. Otherwise it takes 28 px and two units, except ° at 12 px.
                 If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                     zxx = zxx + 14
-                    zzyy = zzyy + 1
+                    sa = sa + 1
                 Else
                     If Strings.Left(st, 1) = "°" Then
                         zxx = zxx + 12
                     Else
                         zxx = zxx + 28
                     End If
-                    zzyy = zzyy + 2
+                    sa = sa + 2
                 End If
 
             End If
@@ -437,7 +437,7 @@ Partial Public Class Form71
 
             '全角が２、あるいはsuが２なら全角数で判断する。
             'あるいは１ならAnscii数で判断。
-            If zzyy >= su * 2 Or zxx > 27 * su Then
+            If sa >= su * 2 Or zxx > 27 * su Then
                 ' On a wrap, a following 。，,｡ is drawn at the end of this line rather than
                 ' starting the next. The appended space and the removal below keep the length
                 ' budget, and the punctuation is then dropped by the normal removal.
@@ -447,7 +447,7 @@ Partial Public Class Form71
                     st = st.Remove(0, 1)
                 End If
                 zyy = zxx
-                zzyy = 0
+                sa = 0
                 yy = yy + kai
                 zxx = 0
 

@@ -6,7 +6,7 @@ Partial Public Class Form71
     ''' </summary>
     Public Sub Gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)
         Dim cx As Integer, xx1 As Integer, kyori As Integer, i As Integer
-        Dim su2 As Integer, u As Integer
+        Dim sa As Integer, u As Integer
         Dim keta As Integer, keta2 As Integer, keta3 As Integer, xx2 As Integer, tempx As Integer
         Dim su5 As Integer, hh As Integer, hh2 As Integer, L As Integer
         Dim h As Integer, tty As String, tty2 As String
@@ -20,7 +20,7 @@ Partial Public Class Form71
         cx = 40
         cy = 12 + yy
         xx1 = 0
-        su2 = 0
+        sa = 0
         ver = False
         ' The pass count is fixed from the original length, but $, &, @, ¢ and # blocks each
         ' consume several characters in one pass. Each such block appends spaces so st never runs
@@ -41,7 +41,7 @@ Partial Public Class Form71
                 Else
                     xx1 = xx1 + 15
                 End If
-                su2 = su2 + 1
+                sa = sa + 1
 
             ElseIf Strings.Left(st, 1) = "$" Then 'イタリック
 
@@ -60,24 +60,24 @@ Partial Public Class Form71
                 g3.DrawString(tty, fnti, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy))
                 ' Italic text advances 32 px per character, twice the width used for @ and ¢ text.
                 xx1 = xx1 + tty.Length * 32
-                su2 = su2 + tty.Length
+                sa = sa + tty.Length
 
             ElseIf Strings.Left(st, 1) = "Ò" Then 'round
                 g3.DrawString("2", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 12))
                 xx1 = xx1 + 12
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ó" Then 'round
                 g3.DrawString("3", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 12))
                 xx1 = xx1 + 12
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "~" Then '塗りつぶし新修正
                 g3.DrawString("3", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy))
                 xx1 = xx1 + 12
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "¡" Then '塗りつぶし新修正
                 g3.DrawString("4", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy))
                 xx1 = xx1 + 12
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Í" Then '丸括弧
 
                 ' bmp1 is reused for every bracket, so it is cleared to white first. The
@@ -90,26 +90,26 @@ Partial Public Class Form71
 
                 ' The net advance is 11 px for an opening bracket and 12 px for a closing one.
                 xx1 = xx1 + 14 - 5 - 3 + 5 - 3 + 3
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ì" Then '丸括弧
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString(")", fnt, Brushes.Black, -4, 0)
                 g3.DrawImage(bmp1, xx + xx1 + 3, cy - 12, 50, 200)
                 xx1 = xx1 + 14 - 5 + 3
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ú" Then '中括弧
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("{", fnt, Brushes.Black, -7, 0)
                 g3.DrawImage(bmp1, xx + xx1 + 5, cy - 12, 50, 200)
                 xx1 = xx1 + 14 - 5 - 3 + 5 - 3 + 3
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ù" Then '中括弧
 
                 g1.FillRectangle(Brushes.White, 0, 0, 50, 100)
                 g1.DrawString("}", fnt, Brushes.Black, -4, 0)
                 g3.DrawImage(bmp1, xx + xx1 + 3, cy - 12, 50, 200)
                 xx1 = xx1 + 14 - 5 + 3
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "&" Then '根号
 
                 st = st.Remove(0, 1)
@@ -137,21 +137,21 @@ Partial Public Class Form71
                         Else
                             xx1 = xx1 + 15
                         End If
-                        su2 = su2 + 1
+                        sa = sa + 1
                     ElseIf Strings.Left(tty, 1) = "^" Then
 
                         g3.DrawString("2", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy))
                         xx1 = xx1 + 12
-                        su2 = su2 + 1
+                        sa = sa + 1
                     Else
                         g3.DrawString(Strings.Left(tty, 1), fnt, Brushes.Black, CSng(xx + xx1), CSng(cy))
                         ' Characters from "(" to "9" advance 14 px; anything else advances 28 px.
                         If Strings.Left(tty, 1) >= "(" And Strings.Left(tty, u) < ":" Then
                             xx1 = xx1 + 14
-                            su2 = su2 + 1
+                            sa = sa + 1
                         Else
                             xx1 = xx1 + 28
-                            su2 = su2 + 1
+                            sa = sa + 1
                         End If
                     End If
                     tty = tty.Remove(0, 1)
@@ -172,7 +172,7 @@ Partial Public Class Form71
                 st = st + tty2
                 g3.DrawString(tty, fnt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy))
                 xx1 = xx1 + tty.Length * 16
-                su2 = su2 + tty.Length
+                sa = sa + tty.Length
             ElseIf Strings.Left(st, 1) = "¢" Then 'underline付き太字新修正
                 st = st.Remove(0, 1)
                 st = st + "   "
@@ -193,27 +193,27 @@ Partial Public Class Form71
                     g3.DrawArc(pen1b, xx + xx1 + 8, cy - 2, 24 + 12, 10, 185, 170)
                 End If
                 xx1 = xx1 + tty.Length * 16
-                su2 = su2 + tty.Length
+                sa = sa + tty.Length
             ElseIf Strings.Left(st, 1) = "Æ" Then '+-
 
                 g3.DrawString("+", fnt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 2))
                 g3.DrawString("-", fnt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy + 8))
                 xx1 = xx1 + 17
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "^" Then '2乗
 
                 g3.DrawString("2", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy))
                 xx1 = xx1 + 12
-                su2 = su2 + 1
+                sa = sa + 1
 
             ElseIf Strings.Left(st, 1) = "Ò" Then 'round
                 g3.DrawString("2", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 12))
                 xx1 = xx1 + 12
-                su2 = su2 + 1
+                sa = sa + 1
             ElseIf Strings.Left(st, 1) = "Ó" Then 'round
                 g3.DrawString("3", fntt, Brushes.Black, CSng(xx + xx1 + 3), CSng(cy - 12))
                 xx1 = xx1 + 12
-                su2 = su2 + 1
+                sa = sa + 1
 
             ElseIf Strings.Left(st, 1) = "#" Then '#
 
@@ -236,12 +236,12 @@ Partial Public Class Form71
                 If tty = "0" Then 'nextの約分の入らない分数 1/2 etc…
                     g3.DrawString("0", fnt, Brushes.Black, CSng(xx + xx1), CSng(cy))
                     xx1 = xx1 + 15
-                    su2 = su2 + 1
+                    sa = sa + 1
 
                 ElseIf tty2 = "1" Then '通分対象
                     g3.DrawString(tty, fnt, Brushes.Black, CSng(xx + xx1), CSng(cy))
                     xx1 = xx1 + tty.Length * 15
-                    su2 = su2 + tty.ToString.Length
+                    sa = sa + tty.ToString.Length
                 Else
                     If tty.ToString.Length < tty2.ToString.Length Then
                         'small
@@ -320,7 +320,7 @@ Partial Public Class Form71
                         keta = tty2.ToString.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + xx1 + 5, 25 + cy - 12, xx + xx1 + keta + 13, 25 + cy - 12)
                         xx1 = xx1 + keta + 7 + 5
-                        su2 = su2 + tty2.ToString.Length + 1
+                        sa = sa + tty2.ToString.Length + 1
                     Else
                         ' Here the denominator is the shorter side, and it shifts right 7 px per
                         ' character of difference.
@@ -399,7 +399,7 @@ Partial Public Class Form71
                         keta = tty.ToString.Length * 14 + 5
                         g3.DrawLine(pen1b, xx + xx1 + 5, 25 + cy - 12, xx + xx1 + keta + 7 + tempx, 25 + cy - 12)
                         xx1 = xx1 + keta + 7 + 5 + tempx - 5
-                        su2 = su2 + tty.ToString.Length + 1
+                        sa = sa + tty.ToString.Length + 1
                     End If
                 End If
             Else
@@ -408,20 +408,20 @@ Partial Public Class Form71
                 ' Others count as two units and advance 28 px, except ° at 12 px.
                 If Strings.Left(st, 1).Length = LenB(Strings.Left(st, 1)) Then
                     xx1 = xx1 + 14
-                    su2 = su2 + 1
+                    sa = sa + 1
                 Else
                     If Strings.Left(st, 1) = "°" Then
                         xx1 = xx1 + 12
                     Else
                         xx1 = xx1 + 28
                     End If
-                    su2 = su2 + 2
+                    sa = sa + 2
                 End If
             End If
 
-            ' su2 counts half-width units, so the line wraps after su*2 units or beyond 27*su px.
+            ' sa counts half-width units, so the line wraps after su*2 units or beyond 27*su px.
             ' For example, su = 20 wraps at 40 units or beyond 540 px.
-            If (su2 >= su * 2 Or xx1 > 27 * su) Then 'su
+            If (sa >= su * 2 Or xx1 > 27 * su) Then 'su
 
                 ' A following period or comma is drawn at the end of this line rather than
                 ' starting the next. The appended space keeps the length. The Remove here drops
@@ -433,7 +433,7 @@ Partial Public Class Form71
                     st = st.Remove(0, 1)
                 End If
                 kyori = xx1
-                su2 = 0
+                sa = 0
 
                 cy = cy + cx
                 xx1 = 0
